@@ -1,0 +1,161 @@
+Imports Microsoft.WindowsAPICodePack.Shell
+Imports Microsoft.Win32
+Imports System.Runtime.InteropServices.Marshal
+Imports System.IO
+Imports System.Runtime.InteropServices
+Imports System.Security.Permissions
+Imports System.Text
+Imports System.Net.FtpWebRequest
+Imports System.Management
+
+Partial Public Class Form1
+    Inherits Form
+
+    Dim txt As String
+#Region "Реестр"
+    ''' <summary>
+    ''' Counts only the values directly under path, while the subkey walk below fills the list view
+    ''' through allKeys. j is UInt16, so past 65535 each increment raises OverflowException, the
+    ''' inner Catch swallows it, and the count stays at 65535.
+    ''' </summary>
+    Public Function all_Keys(ByVal key As RegistryKey, ByVal path As String, ByVal listview As ListView, ByVal inAll As Boolean)
+        Dim j As UInt16
+        Try
+            Dim regKey As RegistryKey
+            Dim StrSubKey As String
+            ' The key is opened writable. A missing path gives Nothing, and the outer Catch shows
+            ' the resulting error.
+            regKey = key.OpenSubKey(path, True) 'поиск директирии
+            If inAll = True Then
+                Dim i As Integer
+                For Each StrSubKey In regKey.GetSubKeyNames
+                    Application.DoEvents()
+                    ' Subkeys are handled before this key's own values, so deeper rows appear
+                    ' first in the list.
+                    allKeys(key, path + "\" + StrSubKey, listview, True)
+                Next
+            End If
+            For i = 0 To regKey.ValueCount - 1
+                Try
+                    j += 1
+                Catch ex As Exception
+
+                End Try
+            Next
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
+        Return j
+    End Function
+    Public Sub allKeys(ByVal key As RegistryKey, ByVal path As String, ByVal listview As ListView, ByVal inAll As Boolean)
+        Try
+            Dim regKey As RegistryKey
+            Dim StrSubKey As String
+            regKey = key.OpenSubKey(path, True) 'поиск директирии
+            If inAll = True Then
+                Dim i As Integer
+                For Each StrSubKey In regKey.GetSubKeyNames
+                    Application.DoEvents()
+                    allKeys(key, path + "\" + StrSubKey, listview, True)
+                Next
+            End If
+            For i = 0 To regKey.ValueCount - 1
+                Try
+                    ' CType to String throws for array data such as binary or multi-string values.
+                    ' The empty Catch drops those rows.
+                    Dim Res() As String = {regKey.GetValueNames(i), CType(regKey.GetValue(regKey.GetValueNames(i)), String), regKey.Name}
+                    Dim Itm As New ListViewItem(Res)
+                    listview.Items.Add(Itm)
+                Catch ex As Exception
+
+                End Try
+            Next
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
+    End Sub
+
+    Public Sub Software(ByVal key As RegistryKey, ByVal path As String, ByVal listview As ListView, ByVal inAll As Boolean)
+        Try
+            Dim regKey As RegistryKey
+            Dim StrSubKey As String
+            regKey = key.OpenSubKey(path, True) 'поиск директирии
+            If inAll = True Then
+                Dim i As Integer
+                For Each StrSubKey In regKey.GetSubKeyNames
+                    Application.DoEvents()
+                    allKeys(key, path + "\" + StrSubKey, listview, True)
+                Next
+            End If
+            For i = 0 To regKey.ValueCount - 1
+                Try
+                    Dim Res() As String = {regKey.GetValueNames(i), CType(regKey.GetValue(regKey.GetValueNames(i)), String), regKey.Name}
+                    Dim Itm As New ListViewItem(Res)
+                    listview.Items.Add(Itm)
+                Catch ex As Exception
+
+                End Try
+            Next
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Recursion goes through allKeys, so only the top key's values reach txt. txt is a form field
+    ''' that is never cleared, so each file holds everything built since the form was created.
+    ''' </summary>
+    Public Sub allKeys_(ByVal key As RegistryKey, ByVal path As String, ByVal listview As ListView, ByVal inAll As Boolean)
+        Dim regKey As RegistryKey = key.OpenSubKey(path, True) 'поиск директирии
+        If inAll = True Then
+            Dim StrSubKey As String
+            Dim i As Integer
+            For Each StrSubKey In regKey.GetSubKeyNames
+                Application.DoEvents()
+                allKeys(key, path + "\" + StrSubKey, listview, True)
+            Next
+        End If
+        Dim Res() As String
+        For i = 0 To regKey.ValueCount - 1
+            ' Nothing here is caught, so one failing value ends the sub before the file is
+            ' written.
+            Res = {regKey.GetValueNames(i), Convert.ToString(regKey.GetValue(regKey.GetValueNames(i))), regKey.Name}
+            txt = txt + vbNewLine + "[" + regKey.Name + "]"
+            Dim t As RegistryValueKind = regKey.GetValueKind(regKey.GetValueNames(i))
+            If t = RegistryValueKind.DWord Then
+                txt = txt + vbNewLine + """" + regKey.GetValueNames(i) + """" + "=" + "dword:" & regKey.GetValue(regKey.GetValueNames(i))
+            End If
+            If t = RegistryValueKind.ExpandString Then
+                txt = txt + vbNewLine + """" + regKey.GetValueNames(i) + """" + "=" + "hex(2):" & regKey.GetValue(regKey.GetValueNames(i))
+            End If
+            If t = RegistryValueKind.MultiString Then
+                txt = txt + vbNewLine + """" + regKey.GetValueNames(i) + """" + "=" + "hex(7):" + Convert.ToString(regKey.GetValue(regKey.GetValueNames(i)))
+            End If
+            If t = RegistryValueKind.QWord Then
+                txt = txt + vbNewLine + """" + regKey.GetValueNames(i) + """" + "=" + "hex(b):" & regKey.GetValue(regKey.GetValueNames(i))
+            End If
+            If t = RegistryValueKind.String Then
+                txt = txt + vbNewLine + """" + regKey.GetValueNames(i) + """" + "=" + """" & regKey.GetValue(regKey.GetValueNames(i)) & """"c
+            End If
+            ' Binary values match no branch. They still get a section header and a list row.
+            If t = RegistryValueKind.Unknown Then
+                txt = txt + vbNewLine + """" + regKey.GetValueNames(i) + """" + "=" + """" & regKey.GetValue(regKey.GetValueNames(i)) & """"c
+            End If
+            Dim Itm As New ListViewItem(Res)
+            listview.Items.Add(Itm)
+        Next
+        Try
+            ' False overwrites the file. Only IOException is caught.
+            Dim SW As New StreamWriter("C:\Users\Syvivik\Desktop\m.reg", False, System.Text.Encoding.UTF8)
+            SW.WriteLine(txt)
+            SW.Flush()
+            SW.Close()
+            SW = Nothing
+        Catch ex As IOException
+            MsgBox(ex.ToString)
+
+        End Try
+
+    End Sub
+#End Region
+End Class

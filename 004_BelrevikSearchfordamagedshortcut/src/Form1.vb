@@ -1,0 +1,326 @@
+Option Explicit On
+Imports System.IO
+Imports System.Threading
+
+
+Public Class Form1
+
+    Dim x_stop As Boolean = False
+
+    Public language() As String
+
+
+    Dim folder As String
+
+
+    Private oContext As New ContextMenuStrip
+
+    Dim all_size As UInteger
+    Dim all_size_file As UInteger
+    Dim time_n As UInteger
+
+    Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+
+        x_stop = True
+
+    End Sub
+
+    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Try
+            'читаем значение реестра
+            folder = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik", "language", "en-EN")
+            ' Lines are read by position; indexes 0 to 18 are used across the form.
+            language = IO.File.ReadAllLines(Application.StartupPath & "\language\" & folder & "\msfds.lng")
+            Button4.Text = language(13)
+            Text = "Belrevik Search for damaged shortcuts"
+
+            With ListView1
+                .HeaderStyle = ColumnHeaderStyle.Clickable
+                .FullRowSelect = True
+                .GridLines = True
+                .HideSelection = 0
+                .MultiSelect = 0
+                .View = View.Details
+                .Dock = DockStyle.Fill
+                .ContextMenuStrip = oContext
+                .MultiSelect = True
+                .CheckBoxes = True
+            End With
+            Button1.Text = language(0)
+            Button2.Text = language(1)
+            Button3.Text = language(2)
+            GroupBox1.Text = language(3)
+            ListView1.Columns.Add(language(4))
+            ListView1.Columns.Add(language(5))
+            ListView1.Columns.Add(language(6))
+
+            oContext.RenderMode = ToolStripRenderMode.System
+
+
+            ' The menu is rebuilt on every opening so its count matches the current selection.
+            AddHandler oContext.Opening, AddressOf open_con
+
+
+            Label1.Text = ""
+            Label2.Text = ""
+            Label3.Text = ""
+            Label4.Text = ""
+
+        Catch ex As Exception
+            MsgBox(ex.Message & vbNewLine & "Error loading settings 0x1", MsgBoxStyle.Critical)
+
+            Me.Close()
+        End Try
+
+    End Sub
+
+    Private Sub open_con()
+
+        oContext.Items.Clear()
+
+        Dim oMenuItem As New ToolStripMenuItem
+        oMenuItem.Text = language(7)
+        Dim selected As ListView.SelectedIndexCollection
+        selected = Me.ListView1.SelectedIndices
+        If selected.Count > 1 Then
+            oMenuItem.Text &= " (" & selected.Count & ")"
+        End If
+        oContext.Items.Add(oMenuItem)
+
+        AddHandler oMenuItem.Click, AddressOf openid2
+
+
+
+    End Sub
+
+    Public Sub all_folder(ByVal path As String)
+
+
+        Me.Cursor = Cursors.Arrow
+        ' An exception here ends work on this folder only; each recursive call has its own Try, so
+        ' the caller continues with its next folder.
+        Try
+            ' Each recursive call checks the flag first, so a stop request unwinds the whole tree
+            ' without scanning further folders.
+            If x_stop = True Then Exit Sub
+            Dim info As New DirectoryInfo(path)
+
+
+            ' If reading the access control throws, the catch skips this folder and its subtree.
+            If info.GetAccessControl.AccessRightType.IsNotPublic = False Then
+
+                Dim path_stop_all As String()
+                Dim path_stop_file As String()
+
+                path_stop_file = Directory.GetFiles(path, "*.lnk")
+
+                path_stop_all = Directory.GetDirectories(path)
+
+                ' These totals accumulate across all recursion levels and are reset only when a
+                ' new scan starts.
+                all_size += path_stop_all.Count
+                all_size_file += path_stop_file.Count
+                Label1.Text = language(8) & " " & all_size
+                Label2.Text = language(9) & " " & all_size_file
+                ' Subfolders are scanned before this folder's shortcuts, so deeper broken links
+                ' appear in the list first.
+                For Each folds In path_stop_all
+                    ' DoEvents runs on every folder and every shortcut so the Stop button and form
+                    ' closing can set x_stop while this recursive scan runs on the UI thread.
+                    Application.DoEvents()
+                    all_folder(folds)
+                Next
+                For i = 0 To path_stop_file.Count - 1
+                    ' A shortcut is listed only when its target is non-empty and exists neither as
+                    ' a file nor as a folder.
+                    If ShortcutReader.link_lnk(path_file(path_stop_file(i)), name_lnk(path_stop_file(i))) <> Nothing Then
+                        If IO.File.Exists(ShortcutReader.link_lnk(path_file(path_stop_file(i)), name_lnk(path_stop_file(i)))) = False Then
+                            If IO.Directory.Exists(ShortcutReader.link_lnk(path_file(path_stop_file(i)), name_lnk(path_stop_file(i)))) = False Then
+                                ' The column order matches the headers added on load; SubItems(1),
+                                ' the shortcut path, is what Explorer opens and delete removes.
+                                Dim addd2(2) As String
+                                addd2(0) = program_name(path_stop_file(i))
+                                addd2(1) = path_stop_file(i)
+                                addd2(2) = ShortcutReader.link_lnk(path_file(path_stop_file(i)), name_lnk(path_stop_file(i)))
+                                Dim fff As String() = addd2
+
+                                Dim Liv1 As New ListViewItem(fff)
+                                ' Found items start checked, so deleting acts on all of them
+                                ' unless the user unchecks some.
+                                Liv1.Checked = True
+                                ListView1.Items.Add(Liv1)
+                            End If
+                        End If
+                    End If
+                    Application.DoEvents()
+                Next
+
+            End If
+
+
+        Catch ex As Exception
+
+        End Try
+
+    End Sub
+
+    Private Sub openid()
+
+
+        For Each x As Integer In ListView1.SelectedIndices
+
+            Process.Start("explorer.exe", "e,/root" & ListView1.Items(x).SubItems(1).Text)
+        Next
+
+    End Sub
+    Private Sub openid2()
+
+
+        For Each x As Integer In ListView1.SelectedIndices
+
+            Process.Start("explorer.exe", "/select," & ListView1.Items(x).SubItems(1).Text)
+        Next
+
+    End Sub
+
+    Private Function path_file(ByVal path As String)
+        ' For example, "C:\a\b.lnk" gives "C:\a". A path with no backslash throws.
+        Dim m_Path As String = path.Substring(0, path.LastIndexOf("\"))
+        Return m_Path
+    End Function
+
+    Public Function program_name(ByVal value As String)
+        Dim d As String = value
+        d = d.Remove(0, d.LastIndexOf("\") + 1)
+        ' For example, "C:\a\My.App.lnk" gives "My.App". A name with no dot throws.
+        d = d.Remove(d.LastIndexOf("."), d.Length - d.LastIndexOf("."))
+        Return (d)
+    End Function
+
+    Public Function name_lnk(ByVal value As String)
+        Dim d As String = value
+        ' For example, "C:\a\b.lnk" gives "b.lnk".
+        d = d.Remove(0, d.LastIndexOf("\") + 1)
+        Return (d)
+    End Function
+
+
+    Dim dlg As New FolderBrowserDialog
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+
+        dlg.ShowNewFolderButton = False
+
+        If dlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            ' The flag is cleared before each scan; otherwise a previous stop would end the new
+            ' scan at once.
+            x_stop = False
+            Label1.Text = ""
+            Label2.Text = ""
+            Label3.Text = ""
+            Label4.Text = ""
+
+            Button1.Enabled = False
+            Button2.Enabled = True
+            Button3.Enabled = False
+            all_size = 0
+            all_size_file = 0
+            time_n = Environment.TickCount
+            ListView1.Items.Clear()
+
+            all_folder(dlg.SelectedPath)
+            Label3.Text = language(10) & " " & times_Function(Environment.TickCount - time_n)
+            Label4.Text = language(11) & " " & ListView1.Items.Count
+            Button2.Enabled = False
+            Button1.Enabled = True
+            Button3.Enabled = True
+            Dim s As String
+            ' Day and month are padded to two digits and joined by dots, followed by the year.
+            If Date.Today.Day < 10 Then
+                s &= "0" & Date.Today.Day & "."
+            Else
+                s &= Date.Today.Day & "."
+            End If
+            If Date.Today.Month < 10 Then
+                s &= "0" & Date.Today.Month & "."
+            Else
+                s &= Date.Today.Month & "."
+            End If
+
+            s &= Today.Year
+
+            ' This runs once all_folder returns, whether the scan finished or was stopped.
+            My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik System Care", "Belrevik Search for damaged shortcuts", s, Microsoft.Win32.RegistryValueKind.String)
+        End If
+
+    End Sub
+
+    Private Function times_Function(ByVal times As UInteger)
+
+        Dim mim As UShort
+        ' Under a minute, the result is fractional seconds, for example 1500 gives 1.5. Otherwise
+        ' 125250 gives 2 minutes, 5 seconds and 250 milliseconds.
+        If times < 60000 Then
+            Return times / 1000 & " " & language(16)
+        End If
+
+        Dim sec As UShort = times \ 1000
+        Dim milsec As UShort = times Mod 1000
+
+        While sec >= 60
+            mim += 1
+            sec -= 60
+        End While
+
+
+        Return mim & " " & language(17) & " " & sec & " " & language(16) & " " & milsec & " " & language(18)
+    End Function
+
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+
+        x_stop = True
+        Label4.Text = language(12)
+        Button2.Enabled = False
+        Button1.Enabled = True
+        Button3.Enabled = True
+
+
+    End Sub
+
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+
+        Dim del_flal As UShort = 0
+        For d = 0 To ListView1.Items.Count - 1
+            If ListView1.Items(d).Checked = True Then
+                Try
+                    ' A failed delete replaces the path in that row with the error message.
+                    IO.File.Delete(ListView1.Items(d).SubItems(1).Text)
+                Catch se As Exception
+                    ListView1.Items(d).SubItems(1).Text = se.Message
+                End Try
+
+            End If
+        Next
+        For d = 0 To ListView1.Items.Count - 1
+            ListView1.Items.RemoveAt(d - del_flal)
+            del_flal += 1
+        Next
+
+    End Sub
+
+
+    Private Sub Form1_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
+        ' Button4 stays 10 pixels above the bottom of Panel3, and all buttons are centred
+        ' horizontally.
+        Button4.Top = Panel3.Height - Button4.Height - 10
+        Button1.Left = Panel3.Width / 2 - Button1.Width / 2
+        Button2.Left = Panel3.Width / 2 - Button2.Width / 2
+        Button3.Left = Panel3.Width / 2 - Button3.Width / 2
+        Button4.Left = Panel3.Width / 2 - Button4.Width / 2
+
+    End Sub
+
+    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
+        AboutBox1.Show()
+        AboutBox1.Focus()
+    End Sub
+End Class

@@ -1,0 +1,74 @@
+Imports System.IO
+''' <summary>
+''' Stops the suite's programs before installing; every failure is swallowed so installation goes
+''' on.
+''' </summary>
+Public Class Process_kill
+    Private mass_list_process() As String
+    Private Function list_program(ByVal path As String)
+        Return Directory.GetFiles(path, "*.exe")
+    End Function
+    Public Sub process_kill()
+        ' Only the first process with each name is killed; when none runs, indexing (0) throws and
+        ' is ignored.
+        Try
+            Process.GetProcessesByName("Belrevik Cleaner")(0).Kill()
+        Catch ex As Exception
+
+        End Try
+        Try
+            Process.GetProcessesByName("Belrevik clearing of memory")(0).Kill()
+        Catch ex As Exception
+
+        End Try
+        Try
+            Process.GetProcessesByName("Belrevik recovery point")(0).Kill()
+        Catch ex As Exception
+
+        End Try
+        Try
+            Process.GetProcessesByName("Belrevik Search for damaged shortcuts")(0).Kill()
+        Catch ex As Exception
+
+        End Try
+        Try
+            Process.GetProcessesByName("Belrevik Search for duplicate files")(0).Kill()
+        Catch ex As Exception
+
+        End Try
+        Try
+            Process.GetProcessesByName("Belrevik Search for empty files")(0).Kill()
+        Catch ex As Exception
+
+        End Try
+        Try
+            Process.GetProcessesByName("Belrevik Search for empty folders")(0).Kill()
+        Catch ex As Exception
+
+        End Try
+        Try
+            Process.GetProcessesByName("Belrevik Sort of mp3 files")(0).Kill()
+        Catch ex As Exception
+
+        End Try
+        Try
+            Process.GetProcessesByName("Belrevik System Care")(0).Kill()
+        Catch ex As Exception
+
+        End Try
+        ' Also kills every instance of any process named like an .exe directly in setup_path. One
+        ' failure ends the whole loop, and a missing folder means nothing is killed.
+        Try
+            Dim list_process() As String
+            list_process = list_program(Form1.setup_path)
+            For i As Integer = 0 To list_process.Count - 1
+                Dim mp As Process() = Process.GetProcessesByName(Path.GetFileNameWithoutExtension(list_process(i)))
+                For x As Integer = 0 To mp.Count - 1
+                    mp(x).Kill()
+                Next
+            Next
+        Catch ex As Exception
+
+        End Try
+    End Sub
+End Class
