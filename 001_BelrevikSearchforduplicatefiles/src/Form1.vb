@@ -148,8 +148,9 @@ Public Class Form1
             If x_stop = True Then Exit Sub
             Dim dr As New IO.DirectoryInfo(path)
             ' GetAccessControl throws for a folder whose security data can't be read. The Catch
-            ' below then skips that folder and everything under it.
-            If dr.GetAccessControl().AccessRightType.IsNotPublic = False Then
+            ' below then skips that folder and everything under it. It is read on Windows only: Mono
+            ' does not support it.
+            If Environment.OSVersion.Platform <> PlatformID.Win32NT OrElse dr.GetAccessControl().AccessRightType.IsNotPublic = False Then
                 'выбираем файлы по фильтрам
                 For I As Integer = 0 To filters.Count - 1
                     ' A trailing or doubled ";" in the saved filter yields empty entries, which

@@ -208,14 +208,14 @@ Partial Public Class Form1
     Private Sub expand()
         ' panel_ex True means the side panel is currently open, so this branch collapses it.
         If panel_ex = True Then
-            controll_sver_ra.Image = New Bitmap(Application.StartupPath & "\images\expand.png")
+            controll_sver_ra.Image = New Bitmap(Application.StartupPath & "/images/expand.png")
             panel_s.Width = 0
             ListView_1.Width = Width - 180
             progress_bar_belrevik.Width = ListView_1.Width
             controll_sver_ra.Left = Me.Width - controll_sver_ra.Width
             panel_ex = False
         Else
-            controll_sver_ra.Image = New Bitmap(Application.StartupPath & "\images\turn.png")
+            controll_sver_ra.Image = New Bitmap(Application.StartupPath & "/images/turn.png")
             panel_s.Width = 200
             ' Math.Round uses banker's rounding: a width of 901 gives 450. A width of 900 gives
             ' 720 when collapsed and 450 when expanded.

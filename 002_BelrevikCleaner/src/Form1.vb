@@ -125,7 +125,7 @@ Partial Public Class Form1
                     Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) &
                     "\Belrevik\Exception file\file.mfebase", "")
             End If
-            BackgroundImage = New Bitmap(Application.StartupPath & "\images\form_mc.png")
+            BackgroundImage = New Bitmap(Application.StartupPath & "/images/form_mc.png")
             DoubleBuffered = True
 
             If IO.File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) &
@@ -165,7 +165,7 @@ Partial Public Class Form1
                         Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) &
                         "\Belrevik\Exception file\Keys exception.mfebase")
             End If
-            registry_control.Image = New Bitmap(Application.StartupPath & "\images\registry.png")
+            registry_control.Image = New Bitmap(Application.StartupPath & "/images/registry.png")
             AddHandler registry_control.MouseMove, AddressOf Registry_control_M
             AddHandler registry_control.MouseLeave, AddressOf Registry_control_L
             AddHandler registry_control.MouseClick, AddressOf Registry_control_C
@@ -175,7 +175,7 @@ Partial Public Class Form1
             registry_control.BackgroundImageLayout = ImageLayout.Stretch
             registry_control.SizeMode = PictureBoxSizeMode.StretchImage
             Controls.Add(registry_control)
-            clear_control.Image = New Bitmap(Application.StartupPath & "\images\clear.png")
+            clear_control.Image = New Bitmap(Application.StartupPath & "/images/clear.png")
             AddHandler clear_control.MouseMove, AddressOf clear_control_M
             AddHandler clear_control.MouseLeave, AddressOf clear_control_L
             AddHandler clear_control.MouseClick, AddressOf clear_control_C
@@ -218,7 +218,7 @@ Partial Public Class Form1
             panel_s.AutoScroll = True
             Controls.Add(panel_s)
 
-            controll_sver_ra.Image = New Bitmap(Application.StartupPath & "\images\turn.png")
+            controll_sver_ra.Image = New Bitmap(Application.StartupPath & "/images/turn.png")
             ' AutoSize must be set before Width and Height are read below, because they come from
             ' the image size.
             controll_sver_ra.SizeMode = PictureBoxSizeMode.AutoSize

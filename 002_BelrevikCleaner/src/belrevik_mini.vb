@@ -2,8 +2,8 @@ Public Class belrevik_mini
 
 #Region " Fields "
 
-    Dim minima As New Bitmap(Application.StartupPath & "\images\mini.png")
-    Dim minima_2 As New Bitmap(Application.StartupPath & "\images\mini_move.png")
+    Dim minima As New Bitmap(Application.StartupPath & "/images/mini.png")
+    Dim minima_2 As New Bitmap(Application.StartupPath & "/images/mini_move.png")
 
 #End Region
 

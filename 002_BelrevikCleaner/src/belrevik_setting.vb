@@ -5,8 +5,8 @@ Public Class belrevik_setting
     ''' <summary>
     ''' A missing image file stops the control being created.
     ''' </summary>
-    Dim image_1 As New Bitmap(Application.StartupPath & "\images\setting.png")
-    Dim image_2 As New Bitmap(Application.StartupPath & "\images\setting_move.png")
+    Dim image_1 As New Bitmap(Application.StartupPath & "/images/setting.png")
+    Dim image_2 As New Bitmap(Application.StartupPath & "/images/setting_move.png")
 
 #End Region
 

@@ -3,8 +3,8 @@ Public Class Belrevik_up
 
 #Region " Fields "
 
-    Dim up As New Bitmap(Application.StartupPath & "\images\up.png")
-    Dim up_move As New Bitmap(Application.StartupPath & "\images\up_move.png")
+    Dim up As New Bitmap(Application.StartupPath & "/images/up.png")
+    Dim up_move As New Bitmap(Application.StartupPath & "/images/up_move.png")
     ''' <summary>
     ''' Created in code, not by the designer, and only added to the control on Load.
     ''' </summary>

@@ -2,8 +2,8 @@ Public Class progress_bar
 
 #Region " Fields "
 
-    Dim progres_image As New Bitmap(Application.StartupPath & "\images\progress_bar.png")
-    Dim progres_image_2 As New Bitmap(Application.StartupPath & "\images\progress_bar_2.png")
+    Dim progres_image As New Bitmap(Application.StartupPath & "/images/progress_bar.png")
+    Dim progres_image_2 As New Bitmap(Application.StartupPath & "/images/progress_bar_2.png")
     Dim lbl As New Label
 
 #End Region

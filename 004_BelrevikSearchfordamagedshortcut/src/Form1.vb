@@ -106,8 +106,9 @@ Public Class Form1
             Dim info As New DirectoryInfo(path)
 
 
-            ' If reading the access control throws, the catch skips this folder and its subtree.
-            If info.GetAccessControl.AccessRightType.IsNotPublic = False Then
+            ' If reading the access control throws, the catch skips this folder and its subtree. It is
+            ' read on Windows only: Mono does not support it.
+            If Environment.OSVersion.Platform <> PlatformID.Win32NT OrElse info.GetAccessControl.AccessRightType.IsNotPublic = False Then
 
                 Dim path_stop_all As String()
                 Dim path_stop_file As String()
@@ -184,14 +185,14 @@ Public Class Form1
     End Sub
 
     Private Function path_file(ByVal path As String)
-        ' For example, "C:\a\b.lnk" gives "C:\a". A path with no backslash throws.
-        Dim m_Path As String = path.Substring(0, path.LastIndexOf("\"))
+        ' For example, "C:\a\b.lnk" gives "C:\a". A path with no separator throws.
+        Dim m_Path As String = path.Substring(0, path.LastIndexOf(IO.Path.DirectorySeparatorChar))
         Return m_Path
     End Function
 
     Public Function program_name(ByVal value As String)
         Dim d As String = value
-        d = d.Remove(0, d.LastIndexOf("\") + 1)
+        d = d.Remove(0, d.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
         ' For example, "C:\a\My.App.lnk" gives "My.App". A name with no dot throws.
         d = d.Remove(d.LastIndexOf("."), d.Length - d.LastIndexOf("."))
         Return (d)
@@ -200,7 +201,7 @@ Public Class Form1
     Public Function name_lnk(ByVal value As String)
         Dim d As String = value
         ' For example, "C:\a\b.lnk" gives "b.lnk".
-        d = d.Remove(0, d.LastIndexOf("\") + 1)
+        d = d.Remove(0, d.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
         Return (d)
     End Function
 

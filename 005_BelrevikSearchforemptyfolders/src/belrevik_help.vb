@@ -1,8 +1,8 @@
 Option Explicit On
 
 Public Class belrevik_help
-    Dim image_ As Bitmap = New Bitmap(Application.StartupPath & "\images\help.png")
-    Dim image_2 As Bitmap = New Bitmap(Application.StartupPath & "\images\help_move.png")
+    Dim image_ As Bitmap = New Bitmap(Application.StartupPath & "/images/help.png")
+    Dim image_2 As Bitmap = New Bitmap(Application.StartupPath & "/images/help_move.png")
 
     Private Sub PictureBox1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox1.Click
         AboutBox1.Show()

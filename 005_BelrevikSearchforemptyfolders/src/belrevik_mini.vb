@@ -5,8 +5,8 @@ Public Class belrevik_mini
     ''' <summary>
     ''' A missing image file makes New Bitmap throw here, so the control cannot be created.
     ''' </summary>
-    Dim minima As Bitmap = New Bitmap(Application.StartupPath & "\images\mini.png")
-    Dim minima_2 As Bitmap = New Bitmap(Application.StartupPath & "\images\mini_move.png")
+    Dim minima As Bitmap = New Bitmap(Application.StartupPath & "/images/mini.png")
+    Dim minima_2 As Bitmap = New Bitmap(Application.StartupPath & "/images/mini_move.png")
 
     Private Sub PictureBox1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox1.Click
         Form1.WindowState = FormWindowState.Minimized

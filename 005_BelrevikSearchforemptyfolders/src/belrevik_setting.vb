@@ -4,8 +4,8 @@ Public Class belrevik_setting
     ''' <summary>
     ''' A missing image file makes New Bitmap throw here, so the control cannot be created.
     ''' </summary>
-    Dim image_1 As Bitmap = New Bitmap(Application.StartupPath & "\images\setting.png")
-    Dim image_2 As Bitmap = New Bitmap(Application.StartupPath & "\images\setting_move.png")
+    Dim image_1 As Bitmap = New Bitmap(Application.StartupPath & "/images/setting.png")
+    Dim image_2 As Bitmap = New Bitmap(Application.StartupPath & "/images/setting_move.png")
    
     Private Sub PictureBox1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox1.Click
         MsgBox("В разработке" + vbCrLf + "Автор: Иван Петров")

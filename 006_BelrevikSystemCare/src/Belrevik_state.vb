@@ -29,9 +29,9 @@ Partial Public Class Belrevik_state
     Private Sub Belrevik_state_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         ' Images come from the images folder beside the executable; the Bitmap constructor throws
         ' if a file is missing.
-        imade_ok = New Bitmap(Application.StartupPath & "\images\display_ok.png")
-        imade_warning = New Bitmap(Application.StartupPath & "\images\display_warning.png")
-        imade_error = New Bitmap(Application.StartupPath & "\images\display_error.png")
+        imade_ok = New Bitmap(Application.StartupPath & "/images/display_ok.png")
+        imade_warning = New Bitmap(Application.StartupPath & "/images/display_warning.png")
+        imade_error = New Bitmap(Application.StartupPath & "/images/display_error.png")
         Me.DoubleBuffered = True
 
         ' Order matters: belrevik_sdfs_exe runs last, so its State_Imae value overwrites the

@@ -12,7 +12,7 @@ Public Class NewVerControl
     Private Sub NewVerControl_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Me.Cursor = Cursors.Hand
         ' The Bitmap constructor throws if New.png is missing from the images folder.
-        Me.BackgroundImage = New Bitmap(Application.StartupPath & "\images\New.png")
+        Me.BackgroundImage = New Bitmap(Application.StartupPath & "/images/New.png")
         Dim MyToolTip As New ToolTip
         MyToolTip.SetToolTip(Me, Form1.lang(24))
         Me.DoubleBuffered = True

@@ -45,3 +45,21 @@ Namespace My
         End Property
     End Class
 End Namespace
+
+#If _MyType = "WindowsForms" Then
+    Namespace My
+        
+        <Global.Microsoft.VisualBasic.HideModuleNameAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Runtime.CompilerServices.CompilerGeneratedAttribute()>  _
+        Friend Module MySettingsProperty
+            
+            <Global.System.ComponentModel.Design.HelpKeywordAttribute("My.Settings")>  _
+            Friend ReadOnly Property Settings() As Global.Belrevik_System_Care.My.MySettings
+                Get
+                    Return Global.Belrevik_System_Care.My.MySettings.Default
+                End Get
+            End Property
+        End Module
+    End Namespace
+#End If

@@ -1,0 +1,47 @@
+Imports System.IO
+Imports System.Text
+
+''' <summary>Folders and files that the tests plant.</summary>
+Public Module TestFiles
+    Public Function NewFolder() As String
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "belrevik-test-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dir)
+        Return dir
+    End Function
+
+    ''' <summary>Writes a Shell Link (.lnk) file whose link info holds the target as its local base path.</summary>
+    Public Sub WriteShortcut(ByVal lnkPath As String, ByVal target As String)
+        Dim body As New List(Of Byte)
+        Dim header(&H4B) As Byte
+        BitConverter.GetBytes(&H4C).CopyTo(header, 0)
+        BitConverter.GetBytes(&H2).CopyTo(header, 20) ' HasLinkInfo
+        BitConverter.GetBytes(1).CopyTo(header, 60)
+        body.AddRange(header)
+        Dim volume As Byte() = New Byte(16) {}
+        BitConverter.GetBytes(17).CopyTo(volume, 0)
+        BitConverter.GetBytes(16).CopyTo(volume, 12)
+        Dim basePath As Byte() = Encoding.Default.GetBytes(target & ChrW(0))
+        Dim size As Integer = &H1C + volume.Length + basePath.Length + 1
+        For Each v In New Integer() {size, &H1C, 1, &H1C, &H1C + volume.Length, 0, size - 1}
+            body.AddRange(BitConverter.GetBytes(v))
+        Next
+        body.AddRange(volume)
+        body.AddRange(basePath)
+        body.Add(0)
+        File.WriteAllBytes(lnkPath, body.ToArray())
+    End Sub
+
+    ''' <summary>Waits up to five seconds for a file that another process writes.</summary>
+    Public Sub WaitFor(ByVal file As String)
+        Dim until As Date = Date.Now.AddSeconds(5)
+        While Not IO.File.Exists(file) AndAlso Date.Now < until
+            Threading.Thread.Sleep(100)
+        End While
+        Threading.Thread.Sleep(200)
+    End Sub
+
+    ''' <summary>Raises a control's Click as a mouse click does.</summary>
+    Public Sub ClickOn(ByVal c As Control)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, New Object() {EventArgs.Empty})
+    End Sub
+End Module
