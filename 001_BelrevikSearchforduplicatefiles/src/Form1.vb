@@ -317,7 +317,7 @@ Public Class Form1
     'выборка имён папок
     Private Function name_folder(ByVal path As String)
         ' Returns the text after the last backslash, so "C:\a\b.txt" gives "b.txt".
-        Dim BBi As String = path.Remove(0, path.LastIndexOf("\") + 1)
+        Dim BBi As String = path.Remove(0, path.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
         Return BBi
     End Function
     'сравнение файлов (пока не используется)
@@ -545,7 +545,7 @@ Public Class Form1
     End Sub
     'выбираем только имена в щелевых путях
     Private Function file_names_f(ByVal path As String)
-        path = path.Remove(0, path.LastIndexOf("\") + 1)
+        path = path.Remove(0, path.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
         Return path
     End Function
     'удаление файлов
