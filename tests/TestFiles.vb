@@ -44,4 +44,36 @@ Public Module TestFiles
     Public Sub ClickOn(ByVal c As Control)
         GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, New Object() {EventArgs.Empty})
     End Sub
+
+    ''' <summary>Gives a program's start the command line arguments that a test wants (the runner's own are no switch).</summary>
+    Public Sub SetArguments(ByVal application As Microsoft.VisualBasic.ApplicationServices.ConsoleApplicationBase, ByVal ParamArray args As String())
+        GetType(Microsoft.VisualBasic.ApplicationServices.ConsoleApplicationBase).GetProperty("InternalCommandLine", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(application, New ObjectModel.ReadOnlyCollection(Of String)(args))
+    End Sub
 End Module
+
+''' <summary>While it lives, answers every message box that the code under test shows, and keeps their texts.</summary>
+Public Class MessageBoxes
+    Implements IDisposable
+
+    Public ReadOnly Texts As New List(Of String)
+    Private ReadOnly answer As DialogResult
+    Private WithEvents ticker As New Timer With {.Interval = 50}
+
+    Public Sub New(Optional ByVal answer As DialogResult = DialogResult.OK)
+        Me.answer = answer
+        ticker.Start()
+    End Sub
+
+    Private Sub ticker_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles ticker.Tick
+        For Each w As Form In Application.OpenForms.Cast(Of Form).ToArray()
+            Dim text = w.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            If text Is Nothing OrElse Not w.Visible Then Continue For
+            Texts.Add(CStr(text.GetValue(w)))
+            w.DialogResult = answer
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        ticker.Stop()
+    End Sub
+End Class
