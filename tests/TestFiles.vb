@@ -33,8 +33,8 @@ Public Module TestFiles
 
     ''' <summary>Waits up to five seconds for a file that another process writes.</summary>
     Public Sub WaitFor(ByVal file As String)
-        Dim until As Date = Date.Now.AddSeconds(5)
-        While Not IO.File.Exists(file) AndAlso Date.Now < until
+        Dim deadline As Date = Date.Now.AddSeconds(5)
+        While Not IO.File.Exists(file) AndAlso Date.Now < deadline
             Threading.Thread.Sleep(100)
         End While
         Threading.Thread.Sleep(200)
@@ -76,4 +76,47 @@ Public Class MessageBoxes
     Public Sub Dispose() Implements IDisposable.Dispose
         ticker.Stop()
     End Sub
+
 End Class
+
+''' <summary>Mouse events and the suite's programs as the tests reach them.</summary>
+Public Module Mouse_and_programs
+
+    ''' <summary>Raises a control's mouse event (OnMouseClick, OnMouseDown, ...) as the mouse does.</summary>
+    Public Sub RaiseMouse(ByVal c As Control, ByVal method As String, ByVal button As MouseButtons)
+        GetType(Control).GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, New Object() {New MouseEventArgs(button, 1, 1, 1, 0)})
+    End Sub
+
+    ''' <summary>The processes whose command line names this program of the suite.</summary>
+    Public Function RunningPrograms(ByVal exe As String) As Integer()
+        Dim found As New List(Of Integer)
+        For Each folder In IO.Directory.GetDirectories("/proc")
+            Dim pid As Integer
+            If Not Integer.TryParse(IO.Path.GetFileName(folder), pid) OrElse pid = Process.GetCurrentProcess().Id Then Continue For
+            Try
+                If IO.File.ReadAllText(folder & "/cmdline").Contains(exe) Then found.Add(pid)
+            Catch ex As Exception
+            End Try
+        Next
+        Return found.ToArray()
+    End Function
+
+    ''' <summary>Waits up to ten seconds for a program of the suite to run.</summary>
+    Public Function WaitForProgram(ByVal exe As String) As Boolean
+        Dim deadline As Date = Date.Now.AddSeconds(10)
+        While RunningPrograms(exe).Length = 0 AndAlso Date.Now < deadline
+            Threading.Thread.Sleep(100)
+        End While
+        Return RunningPrograms(exe).Length > 0
+    End Function
+
+    ''' <summary>Ends every program of the suite that a test started.</summary>
+    Public Sub KillPrograms()
+        For Each pid In RunningPrograms("Belrevik ")
+            Try
+                Process.GetProcessById(pid).Kill()
+            Catch ex As Exception
+            End Try
+        Next
+    End Sub
+End Module

@@ -115,21 +115,21 @@ Partial Public Class Belrevik_state
     End Sub
     Private Sub start_belrevik_RP()
         Try
-            Process.Start(Application.StartupPath & "\Belrevik recovery point.exe")
+            Process.Start(Application.StartupPath & IO.Path.DirectorySeparatorChar & "Belrevik recovery point.exe")
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
     Private Sub start_belrevik_cleaner()
         Try
-            Process.Start(Application.StartupPath & "\Belrevik Cleaner.exe")
+            Process.Start(Application.StartupPath & IO.Path.DirectorySeparatorChar & "Belrevik Cleaner.exe")
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
     Private Sub strat_mdfs()
         Try
-            Process.Start(Application.StartupPath & "\Belrevik Search for damaged shortcuts.exe")
+            Process.Start(Application.StartupPath & IO.Path.DirectorySeparatorChar & "Belrevik Search for damaged shortcuts.exe")
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
@@ -242,6 +242,17 @@ Partial Public Class Belrevik_state
             belrevik_sfds = False
             State_Imae = 2
             Exit Sub
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Pressing the left button on the panel starts dragging Form1: mouseOffset keeps the window's place
+    ''' relative to the cursor.
+    ''' </summary>
+    Private Sub Belrevik_state_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        If e.Button = MouseButtons.Left Then
+            mouseOffset = New Point(Form1.Location.X - MousePosition.X, Form1.Location.Y - MousePosition.Y)
+            isMouseDown = True
         End If
     End Sub
 
