@@ -58,7 +58,7 @@ Public Class SystemCareTests
         Assert.Equal({f.lang(11)}, StatusTexts())
     End Sub
 
-    <Fact(Skip:="until the Cleaner builds")>
+    <Fact>
     Public Sub Status_warns_when_the_Cleaner_ran_8_days_ago_and_its_link_starts_it()
         PlantPoint()
         Registry.SetValue(care, "Belrevik Cleaner", DaysAgo(8))

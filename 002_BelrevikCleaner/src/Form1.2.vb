@@ -71,7 +71,7 @@ Partial Public Class Form1
         butt.Label1.Text = lang(0)
         butt.Height = 30
         butt.Width = 90
-        AddHandler butt.Label1.Click, AddressOf clean_registry
+        AddHandler butt.Label1.Click, AddressOf clean_reg_prog
         Me.Controls.Add(butt)
         butt.Hide()
 
@@ -79,7 +79,7 @@ Partial Public Class Form1
         butt2.Label1.Text = lang(1)
         butt2.Height = 30
         butt2.Width = 90
-        AddHandler butt2.Label1.Click, AddressOf clean_file
+        AddHandler butt2.Label1.Click, AddressOf clean_ok
         Me.Controls.Add(butt2)
         butt2.Hide()
         ListView_1.Hide()

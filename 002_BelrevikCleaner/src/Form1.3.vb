@@ -47,7 +47,7 @@ Partial Public Class Form1
                     End Try
                     If ListView_1.Items(i).SubItems.Item(1).Text.Remove(18, ListView_1.Items(i).SubItems.Item(1).Text.Length - 18) = "HKEY_LOCAL_MACHINE" Then
                         Try
-                            allKeys_files(My.Computer.Registry.LocalMachine, ListView_1.Items(i).SubItems.Item(1).Text.Remove(0, 18), True)
+                            allKeys_files(My.Computer.Registry.LocalMachine, ListView_1.Items(i).SubItems.Item(1).Text.Remove(0, 19), True)
                             back_keys = str_allKeys_files
                             If Not back_keys = "" Then
                                 file_reader = str_allKeys_files.ToString.Split(Chr(13))
@@ -81,7 +81,7 @@ Partial Public Class Form1
                         belrevik_reg_file_save(Microsoft.Win32.RegistryHive.LocalMachine, ListView_1.Items(i).SubItems.Item(1).Text, ListView_1.Items(i).SubItems.Item(2).Text)
                     End If
                     If ListView_1.Items(i).SubItems.Item(1).Text.Remove(17, ListView_1.Items(i).SubItems.Item(1).Text.Length - 17) = "HKEY_CLASSES_ROOT" Then
-                        belrevik_reg_file_save(Microsoft.Win32.RegistryHive.CurrentConfig, ListView_1.Items(i).SubItems.Item(1).Text, ListView_1.Items(i).SubItems.Item(2).Text)
+                        belrevik_reg_file_save(Microsoft.Win32.RegistryHive.ClassesRoot, ListView_1.Items(i).SubItems.Item(1).Text, ListView_1.Items(i).SubItems.Item(2).Text)
                     End If
                 End If
             Catch ex As Exception

@@ -166,9 +166,9 @@ Partial Public Class Form1
                         "\Belrevik\Exception file\Keys exception.mfebase")
             End If
             registry_control.Image = New Bitmap(Application.StartupPath & "/images/registry.png")
-            AddHandler registry_control.MouseMove, AddressOf Registry_control_M
-            AddHandler registry_control.MouseLeave, AddressOf Registry_control_L
-            AddHandler registry_control.MouseClick, AddressOf Registry_control_C
+            AddHandler registry_control.MouseMove, AddressOf sregistry_control
+            AddHandler registry_control.MouseLeave, AddressOf sregistry_control2
+            AddHandler registry_control.MouseClick, AddressOf clean_registry
             registry_control.BackColor = Color.Transparent
             registry_control.Location = New Point(350, 200)
             registry_control.Size = New Size(70, 70)
@@ -176,9 +176,9 @@ Partial Public Class Form1
             registry_control.SizeMode = PictureBoxSizeMode.StretchImage
             Controls.Add(registry_control)
             clear_control.Image = New Bitmap(Application.StartupPath & "/images/clear.png")
-            AddHandler clear_control.MouseMove, AddressOf clear_control_M
-            AddHandler clear_control.MouseLeave, AddressOf clear_control_L
-            AddHandler clear_control.MouseClick, AddressOf clear_control_C
+            AddHandler clear_control.MouseMove, AddressOf clea_control
+            AddHandler clear_control.MouseLeave, AddressOf clea_control2
+            AddHandler clear_control.MouseClick, AddressOf clea_control_click
             clear_control.BackColor = Color.Transparent
             clear_control.Location = New Point(250, 200)
             clear_control.Size = New Size(70, 70)
@@ -229,7 +229,7 @@ Partial Public Class Form1
             ' Integer division by "/" yields a Double, which is rounded on assignment. For
             ' example, Height 500 and an image 41 px high give 250 - 20.5 = 229.5, stored as 230.
             controll_sver_ra.Top = Height / 2 - controll_sver_ra.Height / 2
-            AddHandler controll_sver_ra.Click, AddressOf controll_s_ra
+            AddHandler controll_sver_ra.Click, AddressOf expand
             Controls.Add(controll_sver_ra)
 
             progress_bar_belrevik.Size = New Size(Width / 2, 15)
@@ -250,13 +250,13 @@ Partial Public Class Form1
             button_clean_find.Width = 90
             ' The handler is attached to the inner Label1, so only clicks on that label start the
             ' action.
-            AddHandler button_clean_find.Label1.Click, AddressOf button_clean_find_click
+            AddHandler button_clean_find.Label1.Click, AddressOf button_clean_ok
             button_clean_file.Location = New Point(panel_s.Left + button_clean_find.Width + 10,
                                                    panel_s.Top + panel_s.Height + 10 + 20)
             button_clean_file.Label1.Text = lang(1)
             button_clean_file.Height = 30
             button_clean_file.Width = 90
-            AddHandler button_clean_file.Label1.Click, AddressOf button_clean_file_click
+            AddHandler button_clean_file.Label1.Click, AddressOf clean_file
             Dim open_reg As New ToolStripMenuItem
             open_reg.Text = lang(2)
             contex.Items.Add(open_reg)
@@ -265,8 +265,8 @@ Partial Public Class Form1
             up.Text = lang(3)
             contex.Items.Add(up)
 
-            AddHandler open_reg.Click, AddressOf contex_open_reg
-            AddHandler up.Click, AddressOf contex_up
+            AddHandler open_reg.Click, AddressOf open_folder
+            AddHandler up.Click, AddressOf add_to_ex
 
             ' Each menu gets its own items because a ToolStripMenuItem can belong to only one
             ' ToolStrip at a time.
@@ -278,8 +278,8 @@ Partial Public Class Form1
             up2.Text = lang(3)
             contex2.Items.Add(up2)
 
-            AddHandler open_reg2.Click, AddressOf contex2_open_reg
-            AddHandler up2.Click, AddressOf contex2_up
+            AddHandler open_reg2.Click, AddressOf open_regedit
+            AddHandler up2.Click, AddressOf add_to_ex_reg
             ListView_1.Location = New Point(90, 90)
             ListView_1.Width = Width / 2
             ListView_1.Height = Width / 3
@@ -416,9 +416,9 @@ Partial Public Class Form1
         grops_v.Size = New Size(50, 50)
         grops_v.Cursor = System.Windows.Forms.Cursors.Hand
         grops_v.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
-        AddHandler grops_v.MouseMove, AddressOf vk
+        AddHandler grops_v.MouseMove, AddressOf v_move
         AddHandler grops_v.MouseLeave, AddressOf v_normal
-        AddHandler grops_v.MouseClick, AddressOf vk_click
+        AddHandler grops_v.MouseClick, AddressOf v_click
         pan_Share.Controls.Add(grops_v)
 
         grops_g.Location = New Point(grops_v.Width + grops_v.Left + 10, panel_s.Height - 10 - 50)
@@ -426,9 +426,9 @@ Partial Public Class Form1
         grops_g.Size = New Size(50, 50)
         grops_g.Cursor = System.Windows.Forms.Cursors.Hand
         grops_g.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
-        AddHandler grops_g.MouseMove, AddressOf G_plus
+        AddHandler grops_g.MouseMove, AddressOf g_move
         AddHandler grops_g.MouseLeave, AddressOf g_normal
-        AddHandler grops_g.MouseClick, AddressOf G_plus_click
+        AddHandler grops_g.MouseClick, AddressOf g_click
         pan_Share.Controls.Add(grops_g)
 
         grops_f.Location = New Point(grops_g.Width + grops_g.Left + 10, panel_s.Height - 10 - 50)
@@ -437,9 +437,9 @@ Partial Public Class Form1
         grops_f.Size = New Size(50, 50)
         grops_f.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
 
-        AddHandler grops_f.MouseMove, AddressOf fac
+        AddHandler grops_f.MouseMove, AddressOf f_move
         AddHandler grops_f.MouseLeave, AddressOf f_normal
-        AddHandler grops_f.MouseClick, AddressOf fac_click
+        AddHandler grops_f.MouseClick, AddressOf f_click
         pan_Share.Controls.Add(grops_f)
 
         Dim share As Label = New Label
