@@ -13,7 +13,10 @@ Public Class CleanerTests
     Private f As Form1
 
     Public Sub New()
-        If Directory.Exists(belrevik) Then Directory.Delete(belrevik, True)
+        ' The Setup writes the same folder as "belrevik".
+        For Each folder In {belrevik, Path.Combine(Path.GetDirectoryName(belrevik), "belrevik")}
+            If Directory.Exists(folder) Then Directory.Delete(folder, True)
+        Next
         Registry.CurrentUser.DeleteSubKeyTree("Software\Microsoft\Windows\CurrentVersion\Run", False)
         Registry.CurrentUser.DeleteSubKeyTree("Software\belrevik", False)
     End Sub

@@ -472,118 +472,118 @@ Public Class GUI
         progress_bar.Value = 15
         IO.File.WriteAllBytes(patch & "\Microsoft.WindowsAPICodePack.Shell.dll", My.Resources.Microsoft_WindowsAPICodePack_Shell)
 
-        ' Images are saved from resource bitmaps rather than written as raw bytes like the
+        ' Images are saved from resource bitmaps (with "/" paths, which GDI+ takes on every system) rather than written as raw bytes like the
         ' programs and language files.
         progress_bar.Value = 16
-        My.Resources.button.Save(patch & "\images\button.png")
+        My.Resources.button.Save(patch & "/images/button.png")
         progress_bar.Value = 17
-        My.Resources.button_down.Save(patch & "\images\button_down.png")
+        My.Resources.button_down.Save(patch & "/images/button_down.png")
         Application.DoEvents()
 
         progress_bar.Value = 18
 
         progress_bar.Value = 19
-        My.Resources.button_move.Save(patch & "\images\button_move.png")
+        My.Resources.button_move.Save(patch & "/images/button_move.png")
         progress_bar.Value = 20
-        My.Resources.checkbox.Save(patch & "\images\checkbox.png")
+        My.Resources.checkbox.Save(patch & "/images/checkbox.png")
         progress_bar.Value = 21
-        My.Resources.checkbox_checked.Save(patch & "\images\checkbox_checked.png")
+        My.Resources.checkbox_checked.Save(patch & "/images/checkbox_checked.png")
         progress_bar.Value = 22
-        My.Resources.clear.Save(patch & "\images\clear.png")
+        My.Resources.clear.Save(patch & "/images/clear.png")
         progress_bar.Value = 23
-        My.Resources.close.Save(patch & "\images\close.png")
+        My.Resources.close.Save(patch & "/images/close.png")
         progress_bar.Value = 24
-        My.Resources.close_move.Save(patch & "\images\close_move.png")
+        My.Resources.close_move.Save(patch & "/images/close_move.png")
         progress_bar.Value = 25
-        My.Resources.Del.Save(patch & "\images\Del.png")
+        My.Resources.Del.Save(patch & "/images/Del.png")
         progress_bar.Value = 26
-        My.Resources.Del2.Save(patch & "\images\Del2.png")
+        My.Resources.Del2.Save(patch & "/images/Del2.png")
         progress_bar.Value = 27
-        My.Resources.display_error.Save(patch & "\images\display_error.png")
+        My.Resources.display_error.Save(patch & "/images/display_error.png")
         progress_bar.Value = 28
-        My.Resources.display_ok.Save(patch & "\images\display_ok.png")
+        My.Resources.display_ok.Save(patch & "/images/display_ok.png")
         progress_bar.Value = 29
-        My.Resources.display_warning.Save(patch & "\images\display_warning.png")
+        My.Resources.display_warning.Save(patch & "/images/display_warning.png")
         progress_bar.Value = 30
-        My.Resources.expand.Save(patch & "\images\expand.png")
+        My.Resources.expand.Save(patch & "/images/expand.png")
         progress_bar.Value = 31
-        My.Resources.facebook.Save(patch & "\images\facebook.png")
+        My.Resources.facebook.Save(patch & "/images/facebook.png")
         progress_bar.Value = 32
-        My.Resources.facebook_move.Save(patch & "\images\facebook_move.png")
+        My.Resources.facebook_move.Save(patch & "/images/facebook_move.png")
         progress_bar.Value = 33
-        My.Resources.form_com.Save(patch & "\images\form_com.png")
+        My.Resources.form_com.Save(patch & "/images/form_com.png")
         progress_bar.Value = 34
-        My.Resources.form_mc.Save(patch & "\images\form_mc.png")
+        My.Resources.form_mc.Save(patch & "/images/form_mc.png")
         progress_bar.Value = 35
-        My.Resources.form_MSFEF.Save(patch & "\images\form_MSFEF.png")
+        My.Resources.form_MSFEF.Save(patch & "/images/form_MSFEF.png")
         progress_bar.Value = 36
         Application.DoEvents()
 
-        My.Resources.form_MSOMF.Save(patch & "\images\form_MSOMF.png")
+        My.Resources.form_MSOMF.Save(patch & "/images/form_MSOMF.png")
         progress_bar.Value = 37
-        My.Resources.Google_plus.Save(patch & "\images\Google plus.png")
+        My.Resources.Google_plus.Save(patch & "/images/Google plus.png")
         progress_bar.Value = 38
-        My.Resources.Google_plus_move.Save(patch & "\images\Google plus_move.png")
+        My.Resources.Google_plus_move.Save(patch & "/images/Google plus_move.png")
         progress_bar.Value = 39
-        My.Resources.help.Save(patch & "\images\help.png")
+        My.Resources.help.Save(patch & "/images/help.png")
         progress_bar.Value = 40
-        My.Resources.help_move.Save(patch & "\images\help_move.png")
+        My.Resources.help_move.Save(patch & "/images/help_move.png")
         progress_bar.Value = 41
-        My.Resources.Belrevik_System_Care_form.Save(patch & "\images\Belrevik System Care form.png")
+        My.Resources.Belrevik_System_Care_form.Save(patch & "/images/Belrevik System Care form.png")
         progress_bar.Value = 42
-        My.Resources.mini.Save(patch & "\images\mini.png")
+        My.Resources.mini.Save(patch & "/images/mini.png")
         progress_bar.Value = 43
-        My.Resources.mini_move.Save(patch & "\images\mini_move.png")
+        My.Resources.mini_move.Save(patch & "/images/mini_move.png")
         progress_bar.Value = 44
         Application.DoEvents()
 
-        My.Resources.MSFEF_Form.Save(patch & "\images\MSFEF_Form.png")
+        My.Resources.MSFEF_Form.Save(patch & "/images/MSFEF_Form.png")
         progress_bar.Value = 45
-        My.Resources._New.Save(patch & "\images\New.png")
+        My.Resources._New.Save(patch & "/images/New.png")
         progress_bar.Value = 46
-        My.Resources.progress_bar.Save(patch & "\images\progress_bar.png")
+        My.Resources.progress_bar.Save(patch & "/images/progress_bar.png")
         progress_bar.Value = 47
-        My.Resources.progress_bar_2.Save(patch & "\images\progress_bar_2.png")
+        My.Resources.progress_bar_2.Save(patch & "/images/progress_bar_2.png")
 
         progress_bar.Value = 46
-        My.Resources.red.Save(patch & "\images\red.png")
+        My.Resources.red.Save(patch & "/images/red.png")
         progress_bar.Value = 47
-        My.Resources.registry.Save(patch & "\images\registry.png")
+        My.Resources.registry.Save(patch & "/images/registry.png")
         progress_bar.Value = 48
-        My.Resources.setting.Save(patch & "\images\setting.png")
+        My.Resources.setting.Save(patch & "/images/setting.png")
         progress_bar.Value = 49
-        My.Resources.setting_form.Save(patch & "\images\setting_form.png")
+        My.Resources.setting_form.Save(patch & "/images/setting_form.png")
         progress_bar.Value = 50
-        My.Resources.setting_move.Save(patch & "\images\setting_move.png")
+        My.Resources.setting_move.Save(patch & "/images/setting_move.png")
         progress_bar.Value = 51
-        My.Resources.turn.Save(patch & "\images\turn.png")
+        My.Resources.turn.Save(patch & "/images/turn.png")
         progress_bar.Value = 52
-        My.Resources.up.Save(patch & "\images\up.png")
+        My.Resources.up.Save(patch & "/images/up.png")
         progress_bar.Value = 53
-        My.Resources.up_move.Save(patch & "\images\up_move.png")
+        My.Resources.up_move.Save(patch & "/images/up_move.png")
         progress_bar.Value = 54
         Application.DoEvents()
 
-        My.Resources.vk.Save(patch & "\images\vk.png")
+        My.Resources.vk.Save(patch & "/images/vk.png")
         progress_bar.Value = 55
-        My.Resources.vk_move.Save(patch & "\images\vk_move.png")
+        My.Resources.vk_move.Save(patch & "/images/vk_move.png")
         progress_bar.Value = 56
         ' Images for program groups go in their own subfolder, created above.
-        My.Resources.Chrome.Save(patch & "\images\Image group program\Chrome.png")
+        My.Resources.Chrome.Save(patch & "/images/Image group program/Chrome.png")
         progress_bar.Value = 57
-        My.Resources.Internet_Explorer.Save(patch & "\images\Image group program\Internet Explorer.png")
+        My.Resources.Internet_Explorer.Save(patch & "/images/Image group program/Internet Explorer.png")
         progress_bar.Value = 58
-        My.Resources.internet.Save(patch & "\images\Image group program\internet.png")
+        My.Resources.internet.Save(patch & "/images/Image group program/internet.png")
         progress_bar.Value = 59
-        My.Resources.multimedia.Save(patch & "\images\Image group program\multimedia.png")
+        My.Resources.multimedia.Save(patch & "/images/Image group program/multimedia.png")
         progress_bar.Value = 60
-        My.Resources.opera.Save(patch & "\images\Image group program\opera.png")
+        My.Resources.opera.Save(patch & "/images/Image group program/opera.png")
         progress_bar.Value = 61
-        My.Resources.software.Save(patch & "\images\Image group program\software.png")
+        My.Resources.software.Save(patch & "/images/Image group program/software.png")
         progress_bar.Value = 62
-        My.Resources.System.Save(patch & "\images\Image group program\System.png")
+        My.Resources.System.Save(patch & "/images/Image group program/System.png")
         progress_bar.Value = 63
-        My.Resources.utilities.Save(patch & "\images\Image group program\utilities.png")
+        My.Resources.utilities.Save(patch & "/images/Image group program/utilities.png")
 
 
         ' The en-EN and ru-RU sets share file names, so each folder holds one file of each name.
