@@ -71,6 +71,26 @@ Public Class DamagedShortcutsTests
             Assert.Contains("/select," & Path.Combine(dir, "a.lnk"), File.ReadAllText(log))
         End Using
     End Sub
+    <Fact>
+    Public Sub Stop_ends_a_scan_before_it_lists_anything()
+        Dim dir As String = NewFolder()
+        WriteShortcut(Path.Combine(dir, "a.lnk"), Path.Combine(dir, "gone"))
+        Using f As Form1 = ShortcutsForm()
+            f.Button2.Enabled = True
+            f.Button2.PerformClick()
+            f.all_folder(dir)
+            Assert.Equal(0, f.ListView1.Items.Count)
+            Assert.Equal(f.language(12), f.Label4.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub About_opens()
+        Using f As Form1 = ShortcutsForm()
+            f.Button4.PerformClick()
+            Assert.True(Belrevik_Search_for_damaged_shortcuts.My.MyProject.Forms.AboutBox1.Visible)
+        End Using
+    End Sub
 End Class
 
 Module ShortcutsProgram
