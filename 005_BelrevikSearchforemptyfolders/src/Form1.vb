@@ -14,9 +14,12 @@ Public Class Form1
         Text = "Belrevik Search for empty folders"
         ClientSize = New Size(640, 400)
         StartPosition = FormStartPosition.CenterScreen
-        Belrevik_help1.Location = New Point(0, 0)
-        Belrevik_mini1.Location = New Point(60, 0)
-        Belrevik_setting1.Location = New Point(120, 0)
         Controls.AddRange(New Control() {Belrevik_help1, Belrevik_mini1, Belrevik_setting1})
+    End Sub
+
+    ' The buttons take their images' sizes as they load, so they are lined up once shown.
+    Private Sub Form1_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown
+        Belrevik_mini1.Left = Belrevik_help1.Right
+        Belrevik_setting1.Left = Belrevik_mini1.Right
     End Sub
 End Class
