@@ -35,7 +35,7 @@ Public Class CleanerTests
     End Function
 
     Private Function Member(Of T)(ByVal name As String) As T
-        Return CType(GetType(Form1).GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public).GetValue(f), T)
+        Return FieldOf(Of T)(f, name)
     End Function
 
     Private Function Rows() As ListViewItem()
@@ -183,7 +183,7 @@ Public Class CleanerTests
         Using boxes As New MessageBoxes
             Dim view As ListView = Member(Of ListView)("ListView_1")
             view.Items(0).Selected = True
-            GetType(Control).GetMethod("OnMouseDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(view, {New MouseEventArgs(MouseButtons.Left, 2, 1, 1, 0)})
+            RaiseEvent_(view, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 1, 1, 0))
             Assert.Equal(CStr(view.Items(0).Tag), boxes.Texts.Single())
         End Using
         ClickOn(Member(Of belrevik_button)("button_clean_file").Label1)
@@ -247,7 +247,7 @@ Public Class CleanerTests
         Assert.Same(Member(Of Bitmap)("vk_1"), vk.Image)
         RaiseMouse(vk, "OnMouseMove", MouseButtons.None)
         Assert.Same(Member(Of Bitmap)("vk_2"), vk.Image)
-        GetType(Control).GetMethod("OnMouseLeave", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(vk, {EventArgs.Empty})
+        RaiseEvent_(vk, "OnMouseLeave", EventArgs.Empty)
         Assert.Same(Member(Of Bitmap)("vk_1"), vk.Image)
         Assert.Equal(f.lang(4), Member(Of Panel)("pan_Share").Controls.OfType(Of Label).Single().Text)
     End Sub

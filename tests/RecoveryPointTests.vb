@@ -48,7 +48,7 @@ Public Class RecoveryPointTests
         Start()
         Assert.Equal({"3", "before update", "02.01.2026 7:04:05", f.language(66), f.language(72)}, Rows()(0))
         Plant(4, "second", "20260102100000.000000+000", 18, 101)
-        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {New KeyEventArgs(Keys.F5)})
+        RaiseEvent_(f, "OnKeyDown", New KeyEventArgs(Keys.F5))
         Assert.Equal(2, Rows().Length)
         Assert.Equal(5, f.ListView_1.Columns.Count)
     End Sub

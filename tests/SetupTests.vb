@@ -26,7 +26,7 @@ Public Class SetupTests
     End Sub
 
     Private Function Member(Of T)(ByVal name As String) As T
-        Return CType(GetType(GUI).GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(wizard), T)
+        Return FieldOf(Of T)(wizard, name)
     End Function
 
     Private Sub Press(ByVal button As String)

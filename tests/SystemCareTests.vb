@@ -39,7 +39,7 @@ Public Class SystemCareTests
     ''' <summary>The picture that the status panel shows, by the name of the field that holds it.</summary>
     Private Function StatusPicture() As String
         For Each name In {"imade_ok", "imade_warning", "imade_error"}
-            If f.Belrevik_state1.PictureBox1.Image Is GetType(Belrevik_state).GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f.Belrevik_state1) Then Return name
+            If f.Belrevik_state1.PictureBox1.Image Is FieldOf(Of Bitmap)(f.Belrevik_state1, name) Then Return name
         Next
         Return Nothing
     End Function

@@ -40,10 +40,20 @@ Public Module TestFiles
         Threading.Thread.Sleep(200)
     End Sub
 
+    ''' <summary>Raises a control's event through its protected On... method, as the mouse or keyboard does.</summary>
+    Public Sub RaiseEvent_(ByVal c As Control, ByVal method As String, ByVal e As EventArgs)
+        GetType(Control).GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, New Object() {e})
+    End Sub
+
     ''' <summary>Raises a control's Click as a mouse click does.</summary>
     Public Sub ClickOn(ByVal c As Control)
-        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, New Object() {EventArgs.Empty})
+        RaiseEvent_(c, "OnClick", EventArgs.Empty)
     End Sub
+
+    ''' <summary>A field of the code under test that is not public, such as a control that a form creates.</summary>
+    Public Function FieldOf(Of T)(ByVal owner As Object, ByVal name As String) As T
+        Return CType(owner.GetType().GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).GetValue(owner), T)
+    End Function
 
     ''' <summary>Gives a program's start the command line arguments that a test wants (the runner's own are no switch).</summary>
     Public Sub SetArguments(ByVal application As Microsoft.VisualBasic.ApplicationServices.ConsoleApplicationBase, ByVal ParamArray args As String())
@@ -84,7 +94,7 @@ Public Module Mouse_and_programs
 
     ''' <summary>Raises a control's mouse event (OnMouseClick, OnMouseDown, ...) as the mouse does.</summary>
     Public Sub RaiseMouse(ByVal c As Control, ByVal method As String, ByVal button As MouseButtons)
-        GetType(Control).GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, New Object() {New MouseEventArgs(button, 1, 1, 1, 0)})
+        RaiseEvent_(c, method, New MouseEventArgs(button, 1, 1, 1, 0))
     End Sub
 
     ''' <summary>The processes whose command line names this program of the suite.</summary>
