@@ -85,6 +85,16 @@ Public Class DamagedShortcutsTests
     End Sub
 
     <Fact>
+    Public Sub Closing_the_window_during_a_scan_ends_the_program()
+        Dim dir As String = NewFolder()
+        For i As Integer = 1 To 3000
+            Directory.CreateDirectory(Path.Combine(dir, i.ToString()))
+        Next
+        Dim f As Form1 = ShortcutsForm()
+        Assert.True(EndsWhenClosedDuringScan(Belrevik_Search_for_damaged_shortcuts.My.MyProject.Application, f, f.Button1, Function() f.Enabled AndAlso Not f.Button1.Enabled, dir))
+    End Sub
+
+    <Fact>
     Public Sub About_opens()
         Using f As Form1 = ShortcutsForm()
             f.Button4.PerformClick()

@@ -122,6 +122,14 @@ Public Class DuplicateFilesTests
     End Sub
 
     <Fact>
+    Public Sub Closing_the_window_during_a_scan_ends_the_program_after_Yes()
+        For i As Integer = 1 To 3000
+            Plant(i & ".txt", i.ToString())
+        Next
+        Assert.True(EndsWhenClosedDuringScan(Belrevik_Search_for_duplicate_files.My.MyProject.Application, f, f.Button1, Function() f.Button2.Enabled, dir))
+    End Sub
+
+    <Fact>
     Public Sub Context_menu_shows_the_file_in_Explorer_and_About_opens()
         Dim one As String = Plant("one.txt", "same")
         Plant("two.txt", "same")

@@ -55,12 +55,12 @@ Public Class RecoveryPointTests
 
     <Fact>
     Public Sub Type_and_event_names_follow_their_codes()
-        Plant(1, "a", "20261231225959.000000+000", 13, 103)
+        Plant(1, "a", "20261231213000.000000+000", 13, 103)
         Plant(2, "b", "20260101000000.000000+000", 7, 102)
         Plant(3, "c", "20260101000000.000000+000", 12, 101)
         Start()
         Dim r = Rows()
-        Assert.Equal("31.12.2026 26:59:59", r(0)(2))
+        Assert.Equal("01.01.2027 1:30:00", r(0)(2))
         Assert.StartsWith("An application needs to delete", r(0)(3))
         Assert.Equal(f.language(73), r(0)(4))
         Assert.Equal(f.language(71), r(1)(3))

@@ -56,6 +56,16 @@ Public Class SystemCareTests
         Start()
         Assert.Equal("imade_ok", StatusPicture())
         Assert.Equal({f.lang(11)}, StatusTexts())
+        ' The white text stands on the window's dark background picture, as the screen shows it.
+        Dim label As Label = f.Belrevik_state1.Controls.OfType(Of Label).Single()
+        f.Refresh()
+        Dim area As Rectangle = label.RectangleToScreen(label.ClientRectangle)
+        Using shot As New Bitmap(area.Width, area.Height), g As Graphics = Graphics.FromImage(shot)
+            g.CopyFromScreen(area.Location, Point.Empty, area.Size)
+            Dim pixels = Enumerable.Range(0, area.Width).Select(Function(x) shot.GetPixel(x, area.Height \ 2).GetBrightness()).ToArray()
+            Assert.Contains(pixels, Function(b) b > 0.9)
+            Assert.Contains(pixels, Function(b) b < 0.3)
+        End Using
     End Sub
 
     <Fact>

@@ -61,11 +61,13 @@ Public Module TestFiles
     End Sub
 End Module
 
-''' <summary>While it lives, answers every message box that the code under test shows, and keeps their texts.</summary>
+''' <summary>While it lives, answers every message box that the code under test shows, and keeps their texts.
+''' A folder dialog is answered OK with Folder as the chosen folder.</summary>
 Public Class MessageBoxes
     Implements IDisposable
 
     Public ReadOnly Texts As New List(Of String)
+    Public Folder As String
     Private ReadOnly answer As DialogResult
     Private WithEvents ticker As New Timer With {.Interval = 50}
 
@@ -76,6 +78,11 @@ Public Class MessageBoxes
 
     Private Sub ticker_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles ticker.Tick
         For Each w As Form In Application.OpenForms.Cast(Of Form).ToArray()
+            Dim dialog = w.GetType().GetField("owner", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            If dialog IsNot Nothing AndAlso w.Visible AndAlso TypeOf dialog.GetValue(w) Is FolderBrowserDialog Then
+                GetType(FolderBrowserDialog).GetField("selectedPath", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(dialog.GetValue(w), Folder)
+                w.DialogResult = DialogResult.OK
+            End If
             Dim text = w.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
             If text Is Nothing OrElse Not w.Visible Then Continue For
             Texts.Add(CStr(text.GetValue(w)))
@@ -118,6 +125,30 @@ Public Module Mouse_and_programs
             Threading.Thread.Sleep(100)
         End While
         Return RunningPrograms(exe).Length > 0
+    End Function
+
+    ''' <summary>Runs the window in the program's own context as its start does and clicks its search, whose folder dialog
+    ''' gets the folder. Once the scan runs, closes the window (Yes to a question), and tells whether the program then
+    ''' ended by itself.</summary>
+    Public Function EndsWhenClosedDuringScan(ByVal application As Microsoft.VisualBasic.ApplicationServices.WindowsFormsApplicationBase, ByVal f As Form, ByVal search As Control, ByVal scanning As Func(Of Boolean), ByVal folder As String) As Boolean
+        Dim timedOut As Boolean = False
+        Using boxes As New MessageBoxes(DialogResult.Yes) With {.Folder = folder}, closer As New Timer With {.Interval = 20}, watchdog As New Timer With {.Interval = 30000}
+            AddHandler closer.Tick, Sub()
+                                        If scanning() Then closer.Stop() : f.Close()
+                                    End Sub
+            AddHandler watchdog.Tick, Sub()
+                                          timedOut = True
+                                          watchdog.Stop()
+                                          application.ApplicationContext.MainForm = Nothing
+                                          Windows.Forms.Application.ExitThread()
+                                      End Sub
+            f.BeginInvoke(New Action(Sub() ClickOn(search)))
+            closer.Start()
+            watchdog.Start()
+            application.ApplicationContext.MainForm = f
+            Windows.Forms.Application.Run(application.ApplicationContext)
+        End Using
+        Return Not timedOut
     End Function
 
     ''' <summary>Ends every program of the suite that a test started.</summary>

@@ -85,6 +85,9 @@ Public Class Form1
 
             ListView1.Items.Clear()
             all_folder(Fd.SelectedPath, True)
+            ' Under Mono the scan's DoEvents takes the quit that closing the window posts. It is posted again, with
+            ' no main form, since Mono posts it to the main form's window, which is gone.
+            If IsDisposed Then My.Application.ApplicationContext.MainForm = Nothing : Application.Exit() : Exit Sub
             If IO.File.Exists(Application.LocalUserAppDataPath & "\Belrevik Search for duplicate files") = True Then IO.File.Delete(Application.LocalUserAppDataPath & "\Belrevik Search for duplicate files")
             Label6.Text = language_files(1) & " " & times_Function(Convert.ToUInt32(Environment.TickCount - begining_times))
 

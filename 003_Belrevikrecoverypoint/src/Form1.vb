@@ -328,10 +328,10 @@ Public Class Form1
             ' The string is read by position: chars 0-3 year, 4-5 month, 6-7 day, 8-9 hour, 10-11
             ' minutes, 12-13 seconds, giving "dd.MM.yyyy H:mm:ss". A string shorter than 14
             ' characters throws here.
+            ' The moment is moved 4 hours on, date included, so 22:00 on the 14th shows as 2:00 on
+            ' the 15th.
+            str = Date.ParseExact(str.Substring(0, 14), "yyyyMMddHHmmss", Globalization.CultureInfo.InvariantCulture).AddHours(4).ToString("yyyyMMddHHmmss")
             Dim i As Integer = CInt(CStr(str.Chars(8)) & str.Chars(9))
-            ' A fixed 4 is added to the hour with no wrap, so hour 05 shows as 9 and hour 22 shows
-            ' as 26.
-            i = i + 4
             Return (str.Chars(6) & str.Chars(7) & "." & str.Chars(4) & str.Chars(5) & "." & str.Chars(0) & str.Chars(1) & str.Chars(2) & str.Chars(3) & " " & i.ToString & ":" & str.Chars(10) & str.Chars(11) & ":" & str.Chars(12) & str.Chars(13))
         End If
     End Function

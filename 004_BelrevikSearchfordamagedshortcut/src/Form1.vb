@@ -229,6 +229,9 @@ Public Class Form1
             ListView1.Items.Clear()
 
             all_folder(dlg.SelectedPath)
+            ' Under Mono the scan's DoEvents takes the quit that closing the window posts. It is posted again, with
+            ' no main form, since Mono posts it to the main form's window, which is gone.
+            If IsDisposed Then My.Application.ApplicationContext.MainForm = Nothing : Application.Exit() : Exit Sub
             Label3.Text = language(10) & " " & times_Function(Environment.TickCount - time_n)
             Label4.Text = language(11) & " " & ListView1.Items.Count
             Button2.Enabled = False

@@ -17,7 +17,6 @@ Public Class Form1
         MaximizeBox = False
         StartPosition = FormStartPosition.CenterScreen
         ClientSize = New Size(619, 420)
-        BackColor = Color.White
     End Sub
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -25,7 +24,8 @@ Public Class Form1
             Dim folder As String = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik", "language", "en-EN")
             lang = IO.File.ReadAllLines(Application.StartupPath & "\language\" & folder & "\MSC.lng")
             Text = lang(0)
-            Belrevik_state1 = New Belrevik_state With {.Location = New Point(0, 0)}
+            BackgroundImage = New Bitmap(Application.StartupPath & "/images/Belrevik System Care form.png")
+            Belrevik_state1 = New Belrevik_state With {.Location = New Point(0, 0), .BackColor = Color.Transparent}
             Controls.Add(Belrevik_state1)
             ' Tile name line, image and executable of each tool.
             Dim tools(,) As String = {{1, "clear.png", "Belrevik Cleaner.exe"}, {2, "turn.png", "Belrevik recovery point.exe"},
