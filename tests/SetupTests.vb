@@ -36,10 +36,12 @@ Public Class SetupTests
     <Fact>
     Public Sub Install_writes_the_suite_its_app_data_and_its_registry_values()
         Start()
-        f.setup_path = folder
-        f.UninstallString = folder & "\Uninstall.exe"
         Press("button_next")
         Assert.True(Member(Of Panel)("panel_2").Visible)
+        Using boxes As New MessageBoxes With {.Folder = Path.GetDirectoryName(folder)}
+            Press("button_brow")
+        End Using
+        Assert.Equal(folder, Member(Of TextBox)("text_box").Text)
         Press("button_next")
         Assert.Contains("License Agreement", Member(Of RichTextBox)("rich").Text)
         Using boxes As New MessageBoxes
@@ -68,7 +70,7 @@ Public Class SetupTests
         Assert.True(Directory.Exists(Path.Combine(app_data, "Registry backup")))
         Dim uninstall As String = "HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\Windows\CurrentVersion\Uninstall\Belrevik System Care"
         Assert.Equal(folder, Registry.GetValue(uninstall, "InstallLocation", ""))
-        Assert.Equal(folder & "\Uninstall.exe", Registry.GetValue(uninstall, "UninstallString", ""))
+        Assert.Equal(Path.Combine(folder, "Uninstall.exe"), Registry.GetValue(uninstall, "UninstallString", ""))
         Assert.Equal("en-EN", Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik", "language", ""))
         Assert.Equal(5, Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik Cleaner", "Max file life", Nothing))
         Assert.Equal("*.*", Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik Search for duplicate files", "Filter", Nothing))

@@ -58,8 +58,8 @@ Public Class GUI
         panel_4.Hide()
         ' Default target, replaced by open_path when the user browses. UninstallString is always
         ' rebuilt from setup_path so the two stay in step.
-        Form1.setup_path = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles) & "\Belrevik System Care"
-        Form1.UninstallString = Form1.setup_path & "\Uninstall.exe"
+        Form1.setup_path = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles) & IO.Path.DirectorySeparatorChar & "Belrevik System Care"
+        Form1.UninstallString = Form1.setup_path & IO.Path.DirectorySeparatorChar & "Uninstall.exe"
     End Sub
     '=============================================
     Private Sub load_button()
@@ -309,7 +309,7 @@ Public Class GUI
         lbl_F.Location = New Point(Me.Width / 2 - lbl.Width / 2, Me.Height / 3 - lbl.Height / 2)
         panel_2.Controls.Add(lbl_F)
 
-        text_box.Text = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles) & "\Belrevik System Care"
+        text_box.Text = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles) & IO.Path.DirectorySeparatorChar & "Belrevik System Care"
         text_box.Location = New Point(30, lbl.Top + lbl.Height + 20)
         ' The box is disabled so the path can be changed only through open_path. The colours are
         ' set so the path still reads as normal text.
@@ -376,11 +376,11 @@ Public Class GUI
             If dial.SelectedPath(dial.SelectedPath.Length - 1) = "\" Then
                 text_box.Text = dial.SelectedPath & "Belrevik System Care"
                 Form1.setup_path = dial.SelectedPath & "Belrevik System Care"
-                Form1.UninstallString = Form1.setup_path & "\Uninstall.exe"
+                Form1.UninstallString = Form1.setup_path & IO.Path.DirectorySeparatorChar & "Uninstall.exe"
             Else
-                text_box.Text = dial.SelectedPath & "\Belrevik System Care"
-                Form1.setup_path = dial.SelectedPath & "\Belrevik System Care"
-                Form1.UninstallString = Form1.setup_path & "\Uninstall.exe"
+                text_box.Text = dial.SelectedPath & IO.Path.DirectorySeparatorChar & "Belrevik System Care"
+                Form1.setup_path = dial.SelectedPath & IO.Path.DirectorySeparatorChar & "Belrevik System Care"
+                Form1.UninstallString = Form1.setup_path & IO.Path.DirectorySeparatorChar & "Uninstall.exe"
             End If
         End If
     End Sub
@@ -643,8 +643,8 @@ Public Class GUI
         progress_bar.Value = 86
         IO.File.WriteAllBytes(patch & "\Interop.IWshRuntimeLibrary.dll", My.Resources.Interop_IWshRuntimeLibrary)
         progress_bar.Value = 87
-        ' The file name matches Form1.UninstallString, which is built as setup_path &
-        ' "\Uninstall.exe".
+        ' The file name matches Form1.UninstallString, which is built as setup_path, the
+        ' separator and "Uninstall.exe".
         IO.File.WriteAllBytes(patch & "\Uninstall.exe", My.Resources.Uninstall)
 
         Application.DoEvents()
