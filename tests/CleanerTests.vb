@@ -18,6 +18,7 @@ Public Class CleanerTests
             If Directory.Exists(folder) Then Directory.Delete(folder, True)
         Next
         Registry.CurrentUser.DeleteSubKeyTree("Software\Microsoft\Windows\CurrentVersion\Run", False)
+        Registry.CurrentUser.DeleteSubKeyTree("Software\Microsoft\Windows\CurrentVersion\App Paths", False)
         Registry.CurrentUser.DeleteSubKeyTree("Software\belrevik", False)
     End Sub
 
@@ -147,6 +148,34 @@ Public Class CleanerTests
     End Sub
 
     <Fact>
+    Public Sub A_key_whose_default_names_a_missing_program_is_one_row_cleaned_whole_and_restored_whole()
+        Dim app As String = "HKEY_CURRENT_USER\Software\Microsoft\Windows\CurrentVersion\App Paths\gone.exe"
+        Registry.SetValue(app, "", Path.Combine(dir, "gone.exe"))
+        Registry.SetValue(app, "Path", Path.Combine(dir, "gone"), RegistryValueKind.ExpandString)
+        Registry.SetValue(run_key, "gone", Path.Combine(dir, "gone.exe"))
+        Registry.SetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik Cleaner", "list_reg", New Byte() {1, 1, 0, 0}, RegistryValueKind.Binary)
+        Start()
+        SearchRegistry()
+        Assert.Equal({app & "|", run_key & "|gone"}, Rows().Select(Function(r) r.SubItems(1).Text & "|" & r.SubItems(2).Text).OrderBy(Function(t) t).ToArray())
+        ClickOn(Member(Of belrevik_button)("butt2").Label1)
+        Assert.Null(Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\App Paths\gone.exe"))
+        Assert.Empty(Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run").GetValueNames())
+        Assert.Equal("100%", FieldOf(Of Label)(Member(Of progress_bar)("progress_bar_belrevik"), "lbl").Text)
+
+        Dim settings As Setting = Belrevik_Cleaner.My.MyProject.Forms.Setting
+        ClickOn(f.Controls.OfType(Of belrevik_setting).Single().PictureBox1)
+        Using boxes As New MessageBoxes
+            settings.Button1.PerformClick()
+        End Using
+        Dim restored As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\App Paths\gone.exe")
+        Assert.Equal(Path.Combine(dir, "gone.exe"), restored.GetValue(""))
+        Assert.Equal(RegistryValueKind.String, restored.GetValueKind(""))
+        Assert.Equal(Path.Combine(dir, "gone"), restored.GetValue("Path"))
+        Assert.Equal(RegistryValueKind.ExpandString, restored.GetValueKind("Path"))
+        Assert.Equal(Path.Combine(dir, "gone.exe"), Registry.GetValue(run_key, "gone", Nothing))
+    End Sub
+
+    <Fact>
     Public Sub A_backup_given_on_the_command_line_is_restored()
         Dim backup As String = Path.Combine(dir, "saved.mrb")
         File.WriteAllLines(backup, {"Belrevik Registry Editor Version 1.00", "01.01.2026", "{" & run_key & "}", "[bytes]", "!Binary", "1,255,16",
@@ -180,6 +209,9 @@ Public Class CleanerTests
         Assert.Equal(1, CType(Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik Cleaner", "list_del", Nothing), Byte())(0))
         SearchFiles()
         Assert.Equal({listed, deeper}, Rows().Select(Function(r) r.SubItems(1).Text).OrderBy(Function(p) p).ToArray())
+        ' After Back and a second visit, one double-click still shows the row's details once.
+        ClickOn(Member(Of Belrevik_up)("button_up").pich)
+        SearchFiles()
         Using boxes As New MessageBoxes
             Dim view As ListView = Member(Of ListView)("ListView_1")
             view.Items(0).Selected = True
@@ -205,8 +237,8 @@ Public Class CleanerTests
         Dim view As ListView = Member(Of ListView)("ListView_1")
         view.Items(0).Selected = True
         view.ContextMenuStrip.Items(0).PerformClick()
-        WaitFor(Path.Combine(home, "regedit.log"))
-        Assert.Equal(run_key, Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Windows\CurrentVersion\Applets\Regedit", "LastKey", ""))
+        WaitFor(Path.Combine(home, "regedit.log"), 15)
+        Assert.Equal({run_key}, File.ReadAllLines(Path.Combine(home, "regedit.log")))
         view.ContextMenuStrip.Items(1).PerformClick()
         Assert.Empty(Rows())
         Assert.Contains(run_key & "±gone", File.ReadAllLines(Path.Combine(belrevik, "Exception file", "Keys exception.mfebase")))

@@ -31,9 +31,9 @@ Public Module TestFiles
         File.WriteAllBytes(lnkPath, body.ToArray())
     End Sub
 
-    ''' <summary>Waits up to five seconds for a file that another process writes.</summary>
-    Public Sub WaitFor(ByVal file As String)
-        Dim deadline As Date = Date.Now.AddSeconds(5)
+    ''' <summary>Waits up to five seconds, or as many as given, for a file that another process writes.</summary>
+    Public Sub WaitFor(ByVal file As String, Optional ByVal seconds As Integer = 5)
+        Dim deadline As Date = Date.Now.AddSeconds(seconds)
         While Not IO.File.Exists(file) AndAlso Date.Now < deadline
             Threading.Thread.Sleep(100)
         End While

@@ -33,12 +33,12 @@ Partial Public Class Form1
                             allKeys_files(My.Computer.Registry.CurrentUser, ListView_1.Items(i).SubItems.Item(1).Text.Remove(0, 18), True)
                             back_keys = str_allKeys_files
                             If Not back_keys = "" Then
-                                ' Records are split on carriage returns and each record on the
-                                ' letter "M". Only the first two pieces are passed on, and a
-                                ' record without an "M" throws, which ends this row's backup.
+                                ' Records are split on carriage returns and each record on "±",
+                                ' which no key name holds, into the key and the value name ("" for
+                                ' the key itself and its default value).
                                 file_reader = str_allKeys_files.ToString.Split(Chr(13))
                                 For j = 0 To file_reader.Count - 1
-                                    reg_folder = file_reader(j).Split(CChar("M"))
+                                    reg_folder = file_reader(j).Split("±"c)
                                     belrevik_reg_file_save(Microsoft.Win32.RegistryHive.CurrentUser, reg_folder(0), reg_folder(1))
                                 Next j
                             End If
@@ -52,7 +52,7 @@ Partial Public Class Form1
                             If Not back_keys = "" Then
                                 file_reader = str_allKeys_files.ToString.Split(Chr(13))
                                 For j = 0 To file_reader.Count - 1
-                                    reg_folder = file_reader(j).Split(CChar("M"))
+                                    reg_folder = file_reader(j).Split("±"c)
                                     belrevik_reg_file_save(Microsoft.Win32.RegistryHive.LocalMachine, reg_folder(0), reg_folder(1))
                                 Next j
                             End If
@@ -66,7 +66,7 @@ Partial Public Class Form1
                             If Not back_keys = "" Then
                                 file_reader = str_allKeys_files.ToString.Split(Chr(13))
                                 For j = 0 To file_reader.Count - 1
-                                    reg_folder = file_reader(j).Split(CChar("M"))
+                                    reg_folder = file_reader(j).Split("±"c)
                                     belrevik_reg_file_save(Microsoft.Win32.RegistryHive.ClassesRoot, reg_folder(0), reg_folder(1))
                                 Next j
                             End If
@@ -120,20 +120,15 @@ Partial Public Class Form1
                             ' DeleteSubKeyTree removes the key together with everything below it.
                             My.Computer.Registry.CurrentUser.DeleteSubKeyTree(ListView_1.Items(l).SubItems.Item(1).Text.Remove(0, 18))
                             error_file = error_file + 1
-                            ' Continue For also skips the taskbar and progress update below for
-                            ' this row.
-                            Continue For
                         End If
                         If ListView_1.Items(l).SubItems.Item(1).Text.Remove(18, ListView_1.Items(l).SubItems.Item(1).Text.Length - 18) = "HKEY_LOCAL_MACHINE" Then
                             ' "HKEY_LOCAL_MACHINE\" is 19 characters, hence Remove(0, 19).
                             My.Computer.Registry.LocalMachine.DeleteSubKeyTree(ListView_1.Items(l).SubItems.Item(1).Text.Remove(0, 19))
                             error_file = error_file + 1
-                            Continue For
                         End If
                         If ListView_1.Items(l).SubItems.Item(1).Text.Remove(17, ListView_1.Items(l).SubItems.Item(1).Text.Length - 17) = "HKEY_CLASSES_ROOT" Then
                             My.Computer.Registry.ClassesRoot.DeleteSubKeyTree(ListView_1.Items(l).SubItems.Item(1).Text.Remove(0, 18))
                             error_file = error_file + 1
-                            Continue For
                         End If
                     Else
                         If ListView_1.Items(l).SubItems.Item(1).Text.Remove(17, ListView_1.Items(l).SubItems.Item(1).Text.Length - 17) = "HKEY_CURRENT_USER" Then
@@ -142,19 +137,16 @@ Partial Public Class Form1
                             MyRegistry = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(ListView_1.Items(l).SubItems.Item(1).Text.Remove(0, 18), True)
                             MyRegistry.DeleteValue(ListView_1.Items(l).SubItems.Item(2).Text)
                             error_file = error_file + 1
-                            Continue For
                         End If
                         If ListView_1.Items(l).SubItems.Item(1).Text.Remove(18, ListView_1.Items(l).SubItems.Item(1).Text.Length - 18) = "HKEY_LOCAL_MACHINE" Then
                             MyRegistry = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(ListView_1.Items(l).SubItems.Item(1).Text.Remove(0, 19), True)
                             MyRegistry.DeleteValue(ListView_1.Items(l).SubItems.Item(2).Text)
                             error_file = error_file + 1
-                            Continue For
                         End If
                         If ListView_1.Items(l).SubItems.Item(1).Text.Remove(17, ListView_1.Items(l).SubItems.Item(1).Text.Length - 17) = "HKEY_CLASSES_ROOT" Then
                             MyRegistry = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(ListView_1.Items(l).SubItems.Item(1).Text.Remove(0, 18), True)
                             MyRegistry.DeleteValue(ListView_1.Items(l).SubItems.Item(2).Text)
                             error_file = error_file + 1
-                            Continue For
                         End If
                     End If
                 End If
@@ -248,6 +240,9 @@ Partial Public Class Form1
         ListView_1.Columns.Add(lang(10))
         ListView_1.ShowItemToolTips = True
         ListView_1.ContextMenuStrip = contex
+        ' Joined once however often the view is visited: removing a handler that is not joined does nothing. The
+        ' removal finds the handler because select_items has the event's own signature.
+        RemoveHandler ListView_1.MouseDoubleClick, AddressOf select_items
         AddHandler ListView_1.MouseDoubleClick, AddressOf select_items
 
 
@@ -287,7 +282,7 @@ Partial Public Class Form1
         Next
     End Sub
 
-    Private Sub select_items()
+    Private Sub select_items(ByVal sender As Object, ByVal e As MouseEventArgs)
         For Each i As Integer In ListView_1.SelectedIndices
             MsgBox(ListView_1.Items(i).Tag)
             Try

@@ -29,10 +29,9 @@ Partial Public Class Form1
         If reg = RegistryHive.CurrentUser Then
             belrevik_reg_file += vbNewLine + "{" + path + "}"
             belrevik_reg_file += vbNewLine + "[" + keys + "]"
-            ' VB compares a string with Nothing as if it were "", so both Nothing and an empty
-            ' name skip the value part. The key's unnamed default value is therefore never
-            ' exported, and the entry ends at its "[]" line.
-            If Not keys = Nothing Then
+            ' Only Nothing skips the value part; an empty name is the key's unnamed default value,
+            ' which is exported like any other.
+            If keys IsNot Nothing Then
                 ' Strips "HKEY_CURRENT_USER\" (18 characters) so the rest is relative to
                 ' Registry.CurrentUser. The "{...}" line above keeps the full path because it is
                 ' written before this.
@@ -102,7 +101,7 @@ Partial Public Class Form1
         If reg = RegistryHive.ClassesRoot Then
             belrevik_reg_file += vbNewLine + "{" + path + "}"
             belrevik_reg_file += vbNewLine + "[" + keys + "]"
-            If Not keys = Nothing Then
+            If keys IsNot Nothing Then
                 ' Strips "HKEY_CLASSES_ROOT\" (18 characters) so the rest is relative to
                 ' Registry.ClassesRoot.
                 path = path.Remove(0, 18)
@@ -153,7 +152,7 @@ Partial Public Class Form1
         If reg = RegistryHive.CurrentConfig Then
             belrevik_reg_file += vbNewLine + "{" + path + "}"
             belrevik_reg_file += vbNewLine + "[" + keys + "]"
-            If Not keys = Nothing Then
+            If keys IsNot Nothing Then
                 ' Strips "HKEY_CURRENT_CONFIG\" (20 characters) so the rest is relative to
                 ' Registry.CurrentConfig.
                 path = path.Remove(0, 20)
@@ -201,7 +200,7 @@ Partial Public Class Form1
         If reg = RegistryHive.DynData Then
             belrevik_reg_file += vbNewLine + "{" + path + "}"
             belrevik_reg_file += vbNewLine + "[" + keys + "]"
-            If Not keys = Nothing Then
+            If keys IsNot Nothing Then
                 path = path.Remove(0, 13)
                 Select Case Registry.DynData.OpenSubKey(path, True).GetValueKind(keys) ' Determine the key type.
                     Case RegistryValueKind.Binary '3
@@ -247,7 +246,7 @@ Partial Public Class Form1
         If reg = RegistryHive.LocalMachine Then
             belrevik_reg_file += vbNewLine + "{" + path + "}"
             belrevik_reg_file += vbNewLine + "[" + keys + "]"
-            If Not keys = Nothing Then
+            If keys IsNot Nothing Then
                 ' Strips "HKEY_LOCAL_MACHINE\" (19 characters) so the rest is relative to
                 ' Registry.LocalMachine.
                 path = path.Remove(0, 19)
@@ -298,7 +297,7 @@ Partial Public Class Form1
         If reg = RegistryHive.PerformanceData Then
             belrevik_reg_file += vbNewLine + "{" + path + "}"
             belrevik_reg_file += vbNewLine + "[" + keys + "]"
-            If Not keys = Nothing Then
+            If keys IsNot Nothing Then
                 path = path.Remove(0, 21)
                 Select Case Registry.PerformanceData.OpenSubKey(path, True).GetValueKind(keys) ' Determine the key type.
                     Case RegistryValueKind.Binary '3
@@ -344,7 +343,7 @@ Partial Public Class Form1
         If reg = RegistryHive.Users Then
             belrevik_reg_file += vbNewLine + "{" + path + "}"
             belrevik_reg_file += vbNewLine + "[" + keys + "]"
-            If Not keys = Nothing Then
+            If keys IsNot Nothing Then
                 ' Strips "HKEY_USERS\" (11 characters) so the rest is relative to Registry.Users.
                 path = path.Remove(0, 11)
                 Select Case Registry.Users.OpenSubKey(path, True).GetValueKind(keys) ' Determine the key type.

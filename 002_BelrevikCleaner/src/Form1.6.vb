@@ -72,6 +72,12 @@ Partial Public Class Form1
     Private Sub find_invalid(ByVal regKey As RegistryKey, ByVal key_name As String, ByVal category_text As String, ByVal listview As ListView)
         ' Registry names are compared without case, as Windows does.
         If keys_exception.Contains(key_name, StringComparer.OrdinalIgnoreCase) Then Exit Sub
+        ' A key whose unnamed default value names a missing program (App Paths) is one whole-key row, cleaned with
+        ' all that it holds.
+        If missing_path(TryCast(regKey.GetValue(""), String)) Then
+            listview.Items.Add(New ListViewItem({category_text, key_name, ""}) With {.Tag = regKey.GetValue(""), .Checked = True})
+            Exit Sub
+        End If
         For Each name As String In regKey.GetValueNames()
             ' The unnamed default value stands for the whole key in the list, so it is not offered alone.
             If name = "" OrElse keys_exception.Contains(key_name & "±" & name, StringComparer.OrdinalIgnoreCase) Then Continue For
@@ -129,7 +135,7 @@ Partial Public Class Form1
 
     ''' <summary>
     ''' Fills str_allKeys_files with a record for the key and each of its values, and with those of its subkeys when
-    ''' inAll: records are split by carriage returns and read as the key's full name, "M", and the value name (empty
+    ''' inAll: records are split by carriage returns and read as the key's full name, "±", and the value name (empty
     ''' for the key itself), the form that clean_ok passes on to belrevik_reg_file_save.
     ''' </summary>
     Private Sub allKeys_files(ByVal key As RegistryKey, ByVal path As String, ByVal inAll As Boolean)
@@ -139,9 +145,9 @@ Partial Public Class Form1
 
     Private Sub add_key_records(ByVal regKey As RegistryKey, ByVal inAll As Boolean)
         If Not str_allKeys_files = "" Then str_allKeys_files &= Chr(13)
-        str_allKeys_files &= regKey.Name & "M"
+        str_allKeys_files &= regKey.Name & "±"
         For Each name As String In regKey.GetValueNames()
-            If Not name = "" Then str_allKeys_files &= Chr(13) & regKey.Name & "M" & name
+            If Not name = "" Then str_allKeys_files &= Chr(13) & regKey.Name & "±" & name
         Next
         If inAll Then
             For Each sub_name As String In regKey.GetSubKeyNames()
