@@ -229,18 +229,31 @@ Public Class CleanerTests
     <Fact>
     Public Sub Context_menus_open_regedit_and_Explorer_and_add_exceptions()
         Registry.SetValue(run_key, "gone", Path.Combine(dir, "gone.exe"))
-        Registry.SetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik Cleaner", "list_reg", New Byte() {1, 0, 0, 0}, RegistryValueKind.Binary)
+        ' "\b" in the key's name must reach the log as it is, not as a backspace.
+        Dim app As String = "HKEY_CURRENT_USER\Software\Microsoft\Windows\CurrentVersion\App Paths\bar.exe"
+        Registry.SetValue(app, "", Path.Combine(dir, "bar.exe"))
+        Registry.SetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik Cleaner", "list_reg", New Byte() {1, 1, 0, 0}, RegistryValueKind.Binary)
         Dim home As String = Environment.GetEnvironmentVariable("HOME")
-        File.Delete(Path.Combine(home, "regedit.log"))
+        Dim log As String = Path.Combine(home, "regedit.log")
+        File.Delete(log)
         Start()
         SearchRegistry()
         Dim view As ListView = Member(Of ListView)("ListView_1")
-        view.Items(0).Selected = True
-        view.ContextMenuStrip.Items(0).PerformClick()
-        WaitFor(Path.Combine(home, "regedit.log"), 15)
-        Assert.Equal({run_key}, File.ReadAllLines(Path.Combine(home, "regedit.log")))
+        Dim keys As String() = Rows().Select(Function(r) r.SubItems(1).Text).ToArray()
+        For i As Integer = 0 To 1
+            view.SelectedItems.Clear()
+            view.Items(i).Selected = True
+            view.ContextMenuStrip.Items(0).PerformClick()
+            Dim lines As Integer = i + 1
+            Assert.True(Threading.SpinWait.SpinUntil(Function() File.Exists(log) AndAlso File.ReadAllLines(log).Length = lines, 15000))
+            Threading.Thread.Sleep(2500)
+        Next
+        Assert.Equal({run_key, app}.OrderBy(Function(k) k), keys.OrderBy(Function(k) k))
+        Assert.Equal(keys, File.ReadAllLines(log))
+        view.SelectedItems.Clear()
+        view.Items.Cast(Of ListViewItem).First(Function(r) r.SubItems(2).Text <> "").Selected = True
         view.ContextMenuStrip.Items(1).PerformClick()
-        Assert.Empty(Rows())
+        Assert.Single(Rows())
         Assert.Contains(run_key & "±gone", File.ReadAllLines(Path.Combine(belrevik, "Exception file", "Keys exception.mfebase")))
 
         ClickOn(Member(Of Belrevik_up)("button_up").pich)
@@ -252,7 +265,7 @@ Public Class CleanerTests
         view.Items(0).Selected = True
         view.ContextMenuStrip.Items(0).PerformClick()
         WaitFor(Path.Combine(home, "explorer.log"))
-        Assert.Contains("/select," & file_name, File.ReadAllText(Path.Combine(home, "explorer.log")))
+        Assert.Equal({"/select," & file_name}, File.ReadAllLines(Path.Combine(home, "explorer.log")))
         view.ContextMenuStrip.Items(1).PerformClick()
         Assert.Empty(Rows())
         Assert.Contains(file_name, File.ReadAllLines(Path.Combine(belrevik, "Exception file", "file.mfebase")))
