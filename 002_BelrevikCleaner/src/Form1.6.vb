@@ -74,8 +74,9 @@ Partial Public Class Form1
         If keys_exception.Contains(key_name, StringComparer.OrdinalIgnoreCase) Then Exit Sub
         ' A key whose unnamed default value names a missing program (App Paths) is one whole-key row, cleaned with
         ' all that it holds.
-        If missing_path(TryCast(regKey.GetValue(""), String)) Then
-            listview.Items.Add(New ListViewItem({category_text, key_name, ""}) With {.Tag = regKey.GetValue(""), .Checked = True})
+        Dim default_data As String = TryCast(regKey.GetValue(""), String)
+        If missing_path(default_data) Then
+            listview.Items.Add(New ListViewItem({category_text, key_name, ""}) With {.Tag = default_data, .Checked = True})
             Exit Sub
         End If
         For Each name As String In regKey.GetValueNames()
