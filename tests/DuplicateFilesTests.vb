@@ -55,15 +55,31 @@ Public Class DuplicateFilesTests
     End Sub
 
     <Fact>
+    Public Sub Three_equal_files_make_one_group_and_unreadable_files_none()
+        Dim one As String = Plant("one.txt", "same")
+        Dim two As String = Plant("two.txt", "same")
+        Dim three As String = Plant("three.txt", "same")
+        ' Links to missing files list as files but can't be opened for their checksum.
+        For Each name As String In {"gone1.txt", "gone2.txt"}
+            Process.Start("ln", "-s /nonexistent/" & name & " " & Path.Combine(dir, name)).WaitForExit()
+        Next
+        Scan()
+        Assert.Equal({one, three, two}, ListedPaths())
+        Assert.Single(f.ListView1.Items.Cast(Of ListViewItem).Select(Function(r) r.Group).Distinct())
+    End Sub
+
+    <Fact>
     Public Sub Checked_rows_are_counted_and_sized()
         Plant("a.txt", New String("x"c, 2048))
         Plant("b.txt", New String("x"c, 2048))
+        Plant("c.txt", New String("y"c, 1536))
+        Plant("d.txt", New String("y"c, 1536))
         Scan()
         For Each row As ListViewItem In f.ListView1.Items
             row.Checked = True
         Next
-        Assert.Equal(f.language_files(32) & " 2", f.Label7.Text)
-        Assert.Equal(f.language_files(33) & " 4 " & f.language_files(21), f.Label8.Text)
+        Assert.Equal(f.language_files(32) & " 4", f.Label7.Text)
+        Assert.Equal(f.language_files(33) & " 7 " & f.language_files(21), f.Label8.Text)
     End Sub
 
     <Fact>

@@ -18,7 +18,7 @@ Public Class Form1
     ''' </summary>
     Public kb_mb_gb As Integer
     Public rasmer_kb_mb_gb As String
-    Private begining_times As ULong
+    Private begining_times As Integer
     Private contex As New ContextMenuStrip
     Private Mark_duplicate_files As Boolean
     ''' <summary>
@@ -40,7 +40,7 @@ Public Class Form1
 
         x_stop = False
         ' размер файла по умолчанию
-        file_size = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik Search for duplicate files", "Size file max", 4 * 1024)
+        file_size = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik Search for duplicate files", "Size file max", 4 * 1024), 4 * 1024)
         'фильтр по формату и имени
         only_the_same_format = True
         only_the_same_name = True
@@ -109,7 +109,7 @@ Public Class Form1
         Else
             Dim Minutes As UShort
             ' The UShort conversion throws for runs of about 65,535 seconds or more.
-            Dim seconds As UShort = times / 1000
+            Dim seconds As UShort = times \ 1000
             Dim mm As UShort = times Mod 1000
 
             While seconds >= 60
@@ -251,6 +251,7 @@ Public Class Form1
                                                     Dim lstitem As New ListViewItem(files, group)
                                                     If Mark_duplicate_files = True Then lstitem.Checked = True
                                                     ListView1.Items.Add(lstitem)
+                                                    mass_file(l) = Nothing
                                                     File_add = True
                                                 End If
                                                 Search = True
@@ -266,7 +267,7 @@ Public Class Form1
                                                         Dim lstitem As New ListViewItem(files, group)
                                                         If Mark_duplicate_files = True Then lstitem.Checked = True
                                                         ListView1.Items.Add(lstitem)
-
+                                                        mass_file(l) = Nothing
                                                         File_add = True
 
                                                     End If
@@ -282,7 +283,7 @@ Public Class Form1
                                                     Dim lstitem As New ListViewItem(files, group)
                                                     If Mark_duplicate_files = True Then lstitem.Checked = True
                                                     ListView1.Items.Add(lstitem)
-
+                                                    mass_file(l) = Nothing
                                                     File_add = True
                                                 End If
                                                 Search = True
@@ -306,8 +307,8 @@ Public Class Form1
                                 ListView1.Items.Add(lstitem)
                                 File_add = False
                             End If
-                            ' Clearing the processed path makes the checks above skip it, both as
-                            ' a later group head and as a candidate in later groups.
+                            ' Clearing the processed path, like each matched one above, makes the checks
+                            ' above skip it, both as a later group head and as a candidate in later groups.
                             mass_file(g) = Nothing
                         End If
                     End If
@@ -388,11 +389,11 @@ Public Class Form1
             ListView1.CheckBoxes = True
             ListView1.HeaderStyle = ColumnHeaderStyle.Clickable
             'загружаем сохранённый фильтр
-            filters = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik Search for duplicate files", "Filter", "*.*").ToString.Split(";")
+            filters = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik Search for duplicate files", "Filter", "*.*"), "*.*").ToString.Split(";")
             ' загружаем сохранённую переменную округления до ...
-            r_ound = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik Search for duplicate files", "Round", 2)
+            r_ound = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik Search for duplicate files", "Round", 2), 2)
             ' загружаем сохранённую переменную Кб, Мб, Гб ...
-            kb_mb_gb = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik Search for duplicate files", "Size", 1024)
+            kb_mb_gb = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik Search for duplicate files", "Size", 1024), 1024)
             ' Any other saved divisor leaves the unit text set in the constructor.
             Select Case kb_mb_gb
                 Case 1
@@ -497,7 +498,7 @@ Public Class Form1
     End Function
     'проверка MD5
     Private Function MD5_boolean(ByVal file1 As String, ByVal file2 As String) As Boolean
-        If file1 = file2 Then
+        If file1 = file2 AndAlso file1 <> "NoN" Then
             Return True
         End If
         Return False
@@ -587,7 +588,7 @@ Public Class Form1
     Private Sub ListView1_ItemChecked(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckedEventArgs) Handles ListView1.ItemChecked
         Try
             Label7.Text = language_files(32) & " " & ListView1.CheckedItems.Count
-            Dim R As Int32
+            Dim R As Decimal
             For I As Integer = 0 To ListView1.Items.Count - 1
                 If ListView1.Items(I).Checked = True Then
                     R += ListView1.Items(I).SubItems(3).Text.Remove(ListView1.Items(I).SubItems(3).Text.LastIndexOf(" ") - 1, ListView1.Items(I).SubItems(3).Text.Length - ListView1.Items(I).SubItems(3).Text.LastIndexOf(" ") + 1)
@@ -602,7 +603,7 @@ Public Class Form1
                 Case 1
                     Label8.Text = language_files(33) & " " & R & " " & language_files(20)
                 Case Else
-                    Label8.Text = language_files(33) & " " & R & R
+                    Label8.Text = language_files(33) & " " & R & rasmer_kb_mb_gb
             End Select
 
         Catch ex As Exception
