@@ -43,15 +43,20 @@ Public Class DamagedShortcutsTests
         Dim dir As String = NewFolder()
         WriteShortcut(Path.Combine(dir, "a.lnk"), Path.Combine(dir, "gone1"))
         WriteShortcut(Path.Combine(dir, "b.lnk"), Path.Combine(dir, "gone2"))
+        WriteShortcut(Path.Combine(dir, "c.lnk"), Path.Combine(dir, "gone3"))
         Using f As Form1 = ShortcutsForm()
             f.Show()
             f.all_folder(dir)
             For Each row As ListViewItem In f.ListView1.Items
-                row.Checked = row.SubItems(0).Text = "a"
+                row.Checked = row.SubItems(0).Text <> "b"
             Next
+            ' c.lnk is now a folder, so deleting it as a file fails.
+            File.Delete(Path.Combine(dir, "c.lnk"))
+            Directory.CreateDirectory(Path.Combine(dir, "c.lnk"))
             f.Button3.PerformClick()
             Assert.False(File.Exists(Path.Combine(dir, "a.lnk")))
             Assert.True(File.Exists(Path.Combine(dir, "b.lnk")))
+            Assert.Equal({"b", "c"}, f.ListView1.Items.Cast(Of ListViewItem).Select(Function(r) r.SubItems(0).Text).OrderBy(Function(n) n).ToArray())
         End Using
     End Sub
 

@@ -17,7 +17,7 @@ Public Class Form1
 
     Dim all_size As UInteger
     Dim all_size_file As UInteger
-    Dim time_n As UInteger
+    Dim time_n As Integer
 
     Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
@@ -296,17 +296,21 @@ Public Class Form1
         For d = 0 To ListView1.Items.Count - 1
             If ListView1.Items(d).Checked = True Then
                 Try
-                    ' A failed delete replaces the path in that row with the error message.
+                    ' A failed delete replaces the path in that row with the error message and
+                    ' unchecks it, so the row stays.
                     IO.File.Delete(ListView1.Items(d).SubItems(1).Text)
                 Catch se As Exception
                     ListView1.Items(d).SubItems(1).Text = se.Message
+                    ListView1.Items(d).Checked = False
                 End Try
 
             End If
         Next
         For d = 0 To ListView1.Items.Count - 1
-            ListView1.Items.RemoveAt(d - del_flal)
-            del_flal += 1
+            If ListView1.Items(d - del_flal).Checked = True Then
+                ListView1.Items.RemoveAt(d - del_flal)
+                del_flal += 1
+            End If
         Next
 
     End Sub
