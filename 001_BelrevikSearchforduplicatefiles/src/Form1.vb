@@ -377,7 +377,7 @@ Public Class Form1
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Try
-            folder = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik", "language", "en-EN")
+            folder = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik", "language", "en-EN"), "en-EN")
             'загружаем настройки языка
             language_files = IO.File.ReadAllLines(Application.StartupPath & "\language\" & folder & "\msfdf.lng")
 

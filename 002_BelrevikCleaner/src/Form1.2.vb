@@ -10,8 +10,8 @@ Partial Public Class Form1
 
     Private Sub load_clean_reg_control()
         Dim bit As Byte() = {0, 0, 0, 0}
-        ' If the value is missing, four zero bytes are used. Byte n set to 1 ticks entry n.
-        Dim list As Byte() = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik Cleaner", "list_reg", bit)
+        ' If the key or value is missing, four zero bytes are used. Byte n set to 1 ticks entry n.
+        Dim list As Byte() = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik Cleaner", "list_reg", bit), bit)
         If Not list.Count = 0 Then
             For forn = 0 To list.Count - 1
                 If list(forn) = 1 Then che_box_mass(forn) = True
@@ -91,7 +91,7 @@ Partial Public Class Form1
     End Sub
     Private Sub load_clean_control()
         Dim bit As Byte() = {0, 0, 0, 0}
-        Dim list As Byte() = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik Cleaner", "list_del", bit)
+        Dim list As Byte() = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik Cleaner", "list_del", bit), bit)
         If Not list.Count = 0 Then
             For forn = 0 To list.Count - 1
                 If list(forn) = 1 Then program_list_boolean(forn) = True

@@ -54,7 +54,7 @@ Partial Public Class Form1
             ' The language folder name comes from the registry and defaults to "en-EN". Every .lng
             ' file below is read from that folder, so if one is missing, Load fails with the 0x1
             ' message.
-            folder = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik", "language", "en-EN")
+            folder = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik", "language", "en-EN"), "en-EN")
             lang = IO.File.ReadAllLines(Application.StartupPath & "\language\" & folder & "\Belrevik cleaner.lng",
                                     Encoding.UTF8)
             Text = "Belrevik Cleaner"

@@ -10,8 +10,8 @@ Public Class Form1
     Private folder As String = "Ru-ru"
 
     ''' <summary>
-    ''' Called with a restore point's SequenceNumber; the returned status is not read by any caller
-    ''' shown.
+    ''' Called with a restore point's SequenceNumber; it returns 0 on success. remove_point drops the
+    ''' status; the switches report a failure.
     ''' </summary>
     Public Declare Function SRRemoveRestorePoint Lib "Srclient.dll" (ByVal index As Integer) As Integer
 
@@ -27,6 +27,7 @@ Public Class Form1
         If ListViewSelected.Count <> 0 Then
             If ListViewSelected.Count = 1 Then toll_2.Text = language(50) Else toll_2.Text = language(50) & " (" & ListViewSelected.Count & ")"
             MenuStrip1.Items.Add(toll_2)
+            RemoveHandler toll_2.Click, AddressOf click_menu
             AddHandler toll_2.Click, AddressOf click_menu
         End If
     End Sub
@@ -82,7 +83,8 @@ Public Class Form1
                 ' Removes every point except the last one enumerated; with sequence numbers 5, 6
                 ' and 7, points 5 and 6 are removed and 7 is kept.
                 For tops = 0 To resultsList.Count() - 2
-                    SRRemoveRestorePoint(resultsList(tops))
+                    Dim status As Integer = SRRemoveRestorePoint(resultsList(tops))
+                    If status <> 0 Then Throw New ComponentModel.Win32Exception(status)
                 Next
             End If
             MsgBox(language(51), MsgBoxStyle.Information)
@@ -98,7 +100,8 @@ Public Class Form1
             Dim objWMIService = GetObject("winmgmts:root/default")
             Dim objRestorePoints = objWMIService.InstancesOf("SystemRestore")
             For Each objRestorePoint In objRestorePoints
-                SRRemoveRestorePoint(objRestorePoint.SequenceNumber)
+                Dim status As Integer = SRRemoveRestorePoint(objRestorePoint.SequenceNumber)
+                If status <> 0 Then Throw New ComponentModel.Win32Exception(status)
             Next
             MsgBox(language(52), MsgBoxStyle.Information)
         Catch err As Exception
@@ -144,17 +147,17 @@ Public Class Form1
     Public Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Загрузка настроек
         Try
-            ' The "en-EN" default applies only when the key exists without this value; the result
-            ' names the subfolder under "language".
-            folder = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik", "language", "en-EN")
+            ' "en-EN" when the key or the value is missing; the result names the subfolder under
+            ' "language".
+            folder = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik", "language", "en-EN"), "en-EN")
             ' Each line is one entry, indexed by line; this form reads entries 50 to 73, so the
             ' file needs at least 74 lines.
             language = System.IO.File.ReadAllLines(Application.StartupPath & "\language\" & folder & "\msfdf.lng")
-            name_point = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik recovery point", "Description", "Belrevik recovery point")
+            name_point = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik recovery point", "Description", "Belrevik recovery point"), "Belrevik recovery point")
             ' Stored as strings and passed unchanged to CreateRestorePoint; 18 matches a case in
             ' point_type and 100 one in EventType.
-            RestorePointType = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik recovery point", "Restore Point Type", 18)
-            EventType_ = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik recovery point", "Event Type", 100)
+            RestorePointType = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik recovery point", "Restore Point Type", 18), 18)
+            EventType_ = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik recovery point", "Event Type", 100), 100)
         Catch err As Exception
             MsgBox(err.Message & vbCrLf & "Error loading settings 0x1", MsgBoxStyle.Critical)
             Me.Close()
@@ -222,7 +225,7 @@ Public Class Form1
         Dim toll As New ToolStripMenuItem
         ' With no selection the Else branch runs and the text ends in " (0)".
         If ListViewSelected.Count = 1 Then toll.Text = language(50) Else toll.Text = language(50) & " (" & ListViewSelected.Count & ")"
-        AddHandler oConte.Click, AddressOf click_menu
+        AddHandler toll.Click, AddressOf click_menu
         oConte.Items.Add(toll)
     End Sub
 
@@ -282,6 +285,7 @@ Public Class Form1
             oInParams("RestorePointType") = RestorePointType
             oInParams("EventType") = EventType_
             Dim oOutParams As ManagementBaseObject = oProcess.InvokeMethod("CreateRestorePoint", oInParams, Nothing)
+            If oOutParams("ReturnValue") <> 0 Then Throw New ComponentModel.Win32Exception(CInt(oOutParams("ReturnValue")))
             Dialog1.Close()
             MsgBox(language(60), MsgBoxStyle.Information)
         Catch err As Exception

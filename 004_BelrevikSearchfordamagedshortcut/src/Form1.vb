@@ -28,7 +28,7 @@ Public Class Form1
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             'читаем значение реестра
-            folder = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik", "language", "en-EN")
+            folder = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik", "language", "en-EN"), "en-EN")
             ' Lines are read by position; indexes 0 to 18 are used across the form.
             language = IO.File.ReadAllLines(Application.StartupPath & "\language\" & folder & "\msfds.lng")
             Button4.Text = language(13)

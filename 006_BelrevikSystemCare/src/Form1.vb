@@ -21,7 +21,7 @@ Public Class Form1
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Dim folder As String = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik", "language", "en-EN")
+            Dim folder As String = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik", "language", "en-EN"), "en-EN")
             lang = IO.File.ReadAllLines(Application.StartupPath & "\language\" & folder & "\MSC.lng")
             Text = lang(0)
             BackgroundImage = New Bitmap(Application.StartupPath & "/images/Belrevik System Care form.png")
