@@ -59,12 +59,12 @@ Public Class Form1
             ' Option Strict Off.
             Dim objWMIService = GetObject("winmgmts:root/default")
             Dim objRestorePoints = objWMIService.InstancesOf("SystemRestore")
-            ' Holds at most 101 sequence numbers; a 102nd point raises an index error, which ends
-            ' in the Catch below.
+            ' Starts with room for 101 sequence numbers and grows for more.
             Dim resultsListCurrent(100) As Integer
             Dim j As UInt16 = 0
             'Выборка точек востановления
             For Each objRestorePoint In objRestorePoints
+                If j > resultsListCurrent.GetUpperBound(0) Then ReDim Preserve resultsListCurrent(j)
                 resultsListCurrent(j) = objRestorePoint.SequenceNumber
                 j += 1
             Next
@@ -119,6 +119,7 @@ Public Class Form1
             Dim j As UInt16 = 0
             'Выборка точек востановления
             For Each objRestorePoint In objRestorePoints
+                If j > resultsListCurrent.GetUpperBound(0) Then ReDim Preserve resultsListCurrent(j)
                 resultsListCurrent(j) = objRestorePoint.SequenceNumber
                 j += 1
             Next

@@ -34,8 +34,8 @@ Partial Public Class Belrevik_state
         imade_error = New Bitmap(Application.StartupPath & "/images/display_error.png")
         Me.DoubleBuffered = True
 
-        ' Order matters: belrevik_sdfs_exe runs last, so its State_Imae value overwrites the
-        ' cleaner's when both set one.
+        ' belrevik_sdfs_exe runs last; its State_Imae value overwrites the cleaner's, except that
+        ' its warning leaves the cleaner's error in place.
         load_RP()
         belrevik_cleaner_exe()
         belrevik_sdfs_exe()
@@ -46,7 +46,7 @@ Partial Public Class Belrevik_state
             label_ok.AutoSize = True
             label_ok.ForeColor = Color.White
             label_ok.Font = New System.Drawing.Font(label_ok.Font.FontFamily, 15, FontStyle.Bold, GraphicsUnit.Pixel)
-            label_ok.Location = New Point(Me.PictureBox1.Width + 10, (Me.Height / (2) - label_ok.Width / (2)))
+            label_ok.Location = New Point(Me.PictureBox1.Width + 10, (Me.Height / (2) - label_ok.Height / (2)))
             Me.Controls.Add(label_ok)
         Else
             ' Entries stack downward from y 10: a one-line label adds 15, a two-line label adds
@@ -144,6 +144,7 @@ Partial Public Class Belrevik_state
             Dim chislo_RP(100) As Integer
             Dim sdv As UInt16 = 0
             For Each RP_LOCAL In WMI_RP
+                If sdv > chislo_RP.GetUpperBound(0) Then ReDim Preserve chislo_RP(sdv)
                 chislo_RP(sdv) = RP_LOCAL.SequenceNumber
                 sdv += 1
             Next
@@ -227,7 +228,7 @@ Partial Public Class Belrevik_state
                 Tim_belrevik_sfds = splitst_otvet(0) & "." & splitst_otvet(1) & "." & splitst_otvet(2)
                 If minimum_time(New Date(splitst_otvet(2), splitst_otvet(1), splitst_otvet(0)), 7) Then
                     belrevik_sfds = False
-                    State_Imae = 1
+                    If State_Imae = 0 Then State_Imae = 1
                     Exit Sub
                 End If
             Else

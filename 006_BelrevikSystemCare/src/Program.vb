@@ -18,8 +18,8 @@ Public Class Program
         ' Holds four RGB triples: bytes 0-5 give the halo and fore colours of the hover image,
         ' bytes 6-11 those of the idle image.
         Dim data As Byte() = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik System Care", "Color", New Byte() {&H0, &H0, &H0, &HFF, &HFF, &HFF, &H0, &H0, &H0, &HCF, &HCF, &HCF})
-        ' A stored value shorter than 10 bytes is replaced by this fallback table.
-        If data.Count < 10 Then
+        ' A stored value shorter than 12 bytes is replaced by this fallback table.
+        If data.Count < 12 Then
             data = New Byte() {&HFF, &HFF, &HFF, &H0, &H0, &H0, &HCF, &HCF, &HCF, &H0, &H0, &H0}
         End If
 
@@ -58,9 +58,11 @@ Public Class Program
         Dim gp As New System.Drawing.Drawing2D.GraphicsPath
         'add the text to the graphics path
         gp.AddString(text, fnt.FontFamily, fnt.Style, fnt.Size, textArea, StringFormat.GenericTypographic)
-        g.DrawPath(New Pen(haloColor, 1), gp)
-        'fill in the path with the halo color
-        g.FillPath(New SolidBrush(haloColor), gp)
+        Using pen As New Pen(haloColor, 1), brush As New SolidBrush(haloColor)
+            g.DrawPath(pen, gp)
+            'fill in the path with the halo color
+            g.FillPath(brush, gp)
+        End Using
         'resize the bitmap, set the properties for image smoothing, and  
         'move the image to a bitmap in the size of the source image
         g.Dispose()
@@ -74,10 +76,13 @@ Public Class Program
         ' Stretching the small image back to full size blurs the outline into the halo.
         g.DrawImage(img, textArea)
         'fill in the text path with the fore color
-        g.FillPath(New SolidBrush(foreColor), gp)
+        Using brush As New SolidBrush(foreColor)
+            g.FillPath(brush, gp)
+        End Using
         'release unmanaged resources
         g.Dispose()
         gp.Dispose()
+        img.Dispose()
         'return the new image
         Return haloImage
     End Function
@@ -96,10 +101,9 @@ Public Class Program
             Arg.TextBox1.Text = ""
             If Arg.ShowDialog = Windows.Forms.DialogResult.OK Then
                 Try
-                    ' Unlike left-click, a start failure here shows no message.
                     System.Diagnostics.Process.Start(Program_link, Arg.TextBox1.Text)
                 Catch ex As Exception
-
+                    MsgBox(ex.Message, MsgBoxStyle.Critical)
                 End Try
             End If
 
