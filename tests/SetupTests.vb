@@ -35,6 +35,10 @@ Public Class SetupTests
 
     <Fact>
     Public Sub Install_writes_the_suite_its_app_data_and_its_registry_values()
+        ' A program named like the install folder's first word, beside it, must not be started in the helper's place.
+        Dim planted As String = Path.Combine(Path.GetDirectoryName(folder), "Belrevik")
+        File.WriteAllText(planted, "#!/bin/sh" & vbLf & "touch ""$0.ran""" & vbLf)
+        Process.Start("chmod", "+x " & planted).WaitForExit()
         Start()
         Press("button_next")
         Assert.True(Member(Of Panel)("panel_2").Visible)
@@ -76,6 +80,30 @@ Public Class SetupTests
         Assert.Equal("*.*", Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik Search for duplicate files", "Filter", Nothing))
         Assert.Equal("Belrevik recovery point", Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik recovery point", "Description", Nothing))
         Assert.Equal(12, CType(Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik System Care", "Color", Nothing), Byte()).Length)
+        Threading.Thread.Sleep(1500)
+        Assert.False(File.Exists(planted & ".ran"))
+    End Sub
+
+    <Fact>
+    Public Sub A_failed_install_is_shown_and_the_licence_page_comes_back()
+        ' A file where the install folder goes, so the folder can't be made.
+        File.WriteAllText(folder, "")
+        Start()
+        Press("button_next")
+        Using boxes As New MessageBoxes With {.Folder = Path.GetDirectoryName(folder)}
+            Press("button_brow")
+        End Using
+        Press("button_next")
+        Using boxes As New MessageBoxes
+            Press("button_next")
+            Assert.Equal(2, boxes.Texts.Count)
+        End Using
+        Assert.Equal(2UI, wizard.stat)
+        Assert.True(Member(Of Panel)("panel_4").Visible)
+        Assert.False(Member(Of Panel)("panel_3").Visible)
+        Assert.True(Member(Of Button)("button_next").Enabled)
+        Assert.True(Member(Of Button)("button_back").Enabled)
+        Assert.True(f.ControlBox)
     End Sub
 
     <Fact>

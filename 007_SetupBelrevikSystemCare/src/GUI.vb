@@ -36,10 +36,10 @@ Public Class GUI
         load_button()
         Try
             ' A missing key returns "", and comparing "" with a number throws, so a first install
-            ' falls through to the empty Catch. The prompt appears only when both the major and
-            ' the minor value exceed this setup's.
-            If My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\Windows\CurrentVersion\Uninstall\Belrevik System Care", "VersionMajor", "") > My.Application.Info.Version.Major Then
-                If My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\Windows\CurrentVersion\Uninstall\Belrevik System Care", "VersionMinor", "") > My.Application.Info.Version.Minor Then
+            ' falls through to the empty Catch. The prompt appears when the installed major value
+            ' exceeds this setup's, or equals it with a greater minor value.
+            If My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\Windows\CurrentVersion\Uninstall\Belrevik System Care", "VersionMajor", "") >= My.Application.Info.Version.Major Then
+                If My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\Windows\CurrentVersion\Uninstall\Belrevik System Care", "VersionMinor", "") > My.Application.Info.Version.Minor Or My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\Windows\CurrentVersion\Uninstall\Belrevik System Care", "VersionMajor", "") > My.Application.Info.Version.Major Then
                     If MsgBox("У вас уже установлена более новая версия, хотите продолжить установку ?" & vbCrLf & "Do you have a newer version, you want to continue the installation?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                     Else
                         Application.Exit()
@@ -125,22 +125,34 @@ Public Class GUI
             panel_3.Show()
             Form1.ControlBox = False
 
-            ' Running instances are stopped before old files are cleared and rewritten, since a
-            ' running program keeps its files open.
-            Dim Process As Process_kill = New Process_kill
-            Process.process_kill()
-            free = New File
-            free.del_path()
-            free.App_data_fiel_del()
-            free.App_data_fiel()
-            Dim REG_A As Registry = New Registry()
-            REG_A.del_key()
+            Try
+                ' Running instances are stopped before old files are cleared and rewritten, since a
+                ' running program keeps its files open.
+                Dim Process As Process_kill = New Process_kill
+                Process.process_kill()
+                free = New File
+                free.del_path()
+                free.App_data_fiel_del()
+                free.App_data_fiel()
+                Dim REG_A As Registry = New Registry()
+                REG_A.del_key()
 
-            REG_A.setup()
-            ' Splits on CR only. With CRLF line ends, every entry after the first begins with the
-            ' LF.
-            REG_A.setup_reg(My.Resources.Reg_setup.Split(vbCr))
-            Setup()
+                REG_A.setup()
+                ' Splits on CR only. With CRLF line ends, every entry after the first begins with the
+                ' LF.
+                REG_A.setup_reg(My.Resources.Reg_setup.Split(vbCr))
+                Setup()
+            Catch ex As Exception
+                ' A failed write is shown and the licence page comes back, with Back, Next and the
+                ' close box on again.
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
+                button_back.Enabled = True
+                button_next.Enabled = True
+                Form1.ControlBox = True
+                panel_3.Hide()
+                panel_4.Show()
+                Exit Sub
+            End Try
 
             button_next.Enabled = True
             ' The language is saved only after Setup returns, so an install that throws leaves the
@@ -655,7 +667,7 @@ Public Class GUI
         Try
             ' Shell does not wait for the helper to exit, so the bar reaches 90 before shortcuts
             ' are made. A failure to start it is ignored and does not abort the install.
-            Shell(Form1.setup_path & "\Belrevik Create Shortcut.exe", AppWinStyle.Hide)
+            Shell("""" & Form1.setup_path & "\Belrevik Create Shortcut.exe""", AppWinStyle.Hide)
         Catch ex As Exception
 
         End Try

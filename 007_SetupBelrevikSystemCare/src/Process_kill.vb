@@ -56,15 +56,19 @@ Public Class Process_kill
         Catch ex As Exception
 
         End Try
-        ' Also kills every instance of any process named like an .exe directly in setup_path. One
-        ' failure ends the whole loop, and a missing folder means nothing is killed.
+        ' Also kills every instance of any process named like an .exe directly in setup_path. A
+        ' process that can't be killed is skipped, and a missing folder means nothing is killed.
         Try
             Dim list_process() As String
             list_process = list_program(Form1.setup_path)
             For i As Integer = 0 To list_process.Count - 1
                 Dim mp As Process() = Process.GetProcessesByName(Path.GetFileNameWithoutExtension(list_process(i)))
                 For x As Integer = 0 To mp.Count - 1
-                    mp(x).Kill()
+                    Try
+                        mp(x).Kill()
+                    Catch ex As Exception
+
+                    End Try
                 Next
             Next
         Catch ex As Exception
