@@ -19,6 +19,7 @@ Public Class CleanerTests
         Next
         Registry.CurrentUser.DeleteSubKeyTree("Software\Microsoft\Windows\CurrentVersion\Run", False)
         Registry.CurrentUser.DeleteSubKeyTree("Software\Microsoft\Windows\CurrentVersion\App Paths", False)
+        Registry.LocalMachine.DeleteSubKeyTree("SOFTWARE\Microsoft\Windows\CurrentVersion\App Paths", False)
         Registry.CurrentUser.DeleteSubKeyTree("Software\belrevik", False)
     End Sub
 
@@ -152,11 +153,14 @@ Public Class CleanerTests
         Dim app As String = "HKEY_CURRENT_USER\Software\Microsoft\Windows\CurrentVersion\App Paths\gone.exe"
         Registry.SetValue(app, "", Path.Combine(dir, "gone.exe"))
         Registry.SetValue(app, "Path", Path.Combine(dir, "gone"), RegistryValueKind.ExpandString)
+        Registry.SetValue(app, "list", {"", "ab", ""}, RegistryValueKind.MultiString)
+        Dim machine_app As String = "HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\Windows\CurrentVersion\App Paths\gone2.exe"
+        Registry.SetValue(machine_app, "", Path.Combine(dir, "gone2.exe"))
         Registry.SetValue(run_key, "gone", Path.Combine(dir, "gone.exe"))
         Registry.SetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik Cleaner", "list_reg", New Byte() {1, 1, 0, 0}, RegistryValueKind.Binary)
         Start()
         SearchRegistry()
-        Assert.Equal({app & "|", run_key & "|gone"}, Rows().Select(Function(r) r.SubItems(1).Text & "|" & r.SubItems(2).Text).OrderBy(Function(t) t).ToArray())
+        Assert.Equal({app & "|", run_key & "|gone", machine_app & "|"}, Rows().Select(Function(r) r.SubItems(1).Text & "|" & r.SubItems(2).Text).OrderBy(Function(t) t).ToArray())
         ClickOn(Member(Of belrevik_button)("butt2").Label1)
         Assert.Null(Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\App Paths\gone.exe"))
         Assert.Empty(Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run").GetValueNames())
@@ -172,7 +176,9 @@ Public Class CleanerTests
         Assert.Equal(RegistryValueKind.String, restored.GetValueKind(""))
         Assert.Equal(Path.Combine(dir, "gone"), restored.GetValue("Path"))
         Assert.Equal(RegistryValueKind.ExpandString, restored.GetValueKind("Path"))
+        Assert.Equal({"", "ab", ""}, restored.GetValue("list"))
         Assert.Equal(Path.Combine(dir, "gone.exe"), Registry.GetValue(run_key, "gone", Nothing))
+        Assert.Equal(Path.Combine(dir, "gone2.exe"), Registry.GetValue(machine_app, "", Nothing))
     End Sub
 
     <Fact>
@@ -274,8 +280,12 @@ Public Class CleanerTests
     <Fact>
     Public Sub Settings_save_the_backup_life_and_About_opens()
         Start()
+        Directory.Delete(backups, True)
         Dim settings As Setting = Belrevik_Cleaner.My.MyProject.Forms.Setting
-        settings.Show()
+        Using boxes As New MessageBoxes
+            settings.Show()
+            Assert.Single(boxes.Texts)
+        End Using
         Assert.False(settings.Button1.Enabled)
         settings.TextBox1.Text = "12"
         settings.Button2.PerformClick()
@@ -283,6 +293,33 @@ Public Class CleanerTests
         settings.Close()
         Assert.Equal("12", Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik Cleaner", "Max file life", ""))
         Assert.Equal(12, f.max_day_life)
+    End Sub
+
+    <Fact>
+    Public Sub A_key_tree_is_counted_listed_and_written_as_a_reg_file()
+        Dim key As String = "HKEY_CURRENT_USER\Software\belrevik\export"
+        Registry.SetValue(key, "path", "C:\a ""b""")
+        Registry.SetValue(key, "bytes", New Byte() {1, 2}, RegistryValueKind.Binary)
+        Registry.SetValue(key & "\sub", "count", 10, RegistryValueKind.DWord)
+        Registry.SetValue(key & "\sub", "expand", "%x%", RegistryValueKind.ExpandString)
+        Registry.SetValue(key & "\sub", "list", {"a", "b"}, RegistryValueKind.MultiString)
+        Registry.SetValue(key & "\sub", "big", 1L, RegistryValueKind.QWord)
+        Start()
+        Using view As New ListView
+            Assert.Equal(6, CInt(f.all_Keys(Registry.CurrentUser, "Software\belrevik\export", view, True)))
+            Assert.Empty(view.Items)
+            f.allKeys(Registry.CurrentUser, "Software\belrevik\export", view, False)
+            Assert.Equal({"bytes", "path"}, view.Items.Cast(Of ListViewItem).Select(Function(r) r.Text).OrderBy(Function(t) t).ToArray())
+            Dim desktop As String = Environment.GetFolderPath(Environment.SpecialFolder.Desktop)
+            Directory.CreateDirectory(desktop)
+            f.allKeys_(Registry.CurrentUser, "Software\belrevik\export", view, True)
+            Dim reg As String() = File.ReadAllLines(Path.Combine(desktop, "m.reg"))
+            Assert.Contains("""count""=dword:0000000a", reg)
+            Assert.Contains("""expand""=hex(2):25,00,78,00,25,00,00,00", reg)
+            Assert.Contains("""list""=hex(7):61,00,00,00,62,00,00,00,00,00", reg)
+            Assert.Contains("""big""=hex(b):01,00,00,00,00,00,00,00", reg)
+            Assert.Contains("""path""=""C:\\a \""b\""""", reg)
+        End Using
     End Sub
 
     <Fact>

@@ -244,7 +244,7 @@ Partial Public Class Form1
         Return path
     End Function
     Private Function name_file(ByVal path As String)
-        Return path.Remove(path.LastIndexOf("\"), path.Length - path.LastIndexOf("\"))
+        Return path.Remove(0, path.LastIndexOf("\") + 1)
     End Function
     Private Sub clean_registry()
         ListView_1.Items.Clear()

@@ -136,16 +136,19 @@ Partial Public Class Form1
                             ' throws, and the Catch skips the row.
                             MyRegistry = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(ListView_1.Items(l).SubItems.Item(1).Text.Remove(0, 18), True)
                             MyRegistry.DeleteValue(ListView_1.Items(l).SubItems.Item(2).Text)
+                            MyRegistry.Close()
                             error_file = error_file + 1
                         End If
                         If ListView_1.Items(l).SubItems.Item(1).Text.Remove(18, ListView_1.Items(l).SubItems.Item(1).Text.Length - 18) = "HKEY_LOCAL_MACHINE" Then
                             MyRegistry = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(ListView_1.Items(l).SubItems.Item(1).Text.Remove(0, 19), True)
                             MyRegistry.DeleteValue(ListView_1.Items(l).SubItems.Item(2).Text)
+                            MyRegistry.Close()
                             error_file = error_file + 1
                         End If
                         If ListView_1.Items(l).SubItems.Item(1).Text.Remove(17, ListView_1.Items(l).SubItems.Item(1).Text.Length - 17) = "HKEY_CLASSES_ROOT" Then
                             MyRegistry = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(ListView_1.Items(l).SubItems.Item(1).Text.Remove(0, 18), True)
                             MyRegistry.DeleteValue(ListView_1.Items(l).SubItems.Item(2).Text)
+                            MyRegistry.Close()
                             error_file = error_file + 1
                         End If
                     End If
@@ -200,6 +203,7 @@ Partial Public Class Form1
     Private Sub expand()
         ' panel_ex True means the side panel is currently open, so this branch collapses it.
         If panel_ex = True Then
+            controll_sver_ra.Image.Dispose()
             controll_sver_ra.Image = New Bitmap(Application.StartupPath & "/images/expand.png")
             panel_s.Width = 0
             ListView_1.Width = Width - 180
@@ -207,6 +211,7 @@ Partial Public Class Form1
             controll_sver_ra.Left = Me.Width - controll_sver_ra.Width
             panel_ex = False
         Else
+            controll_sver_ra.Image.Dispose()
             controll_sver_ra.Image = New Bitmap(Application.StartupPath & "/images/turn.png")
             panel_s.Width = 200
             ' Math.Round uses banker's rounding: a width of 901 gives 450. A width of 900 gives
@@ -382,10 +387,9 @@ Partial Public Class Form1
     End Sub
     Public Sub file_ex(ByVal key As Microsoft.Win32.RegistryKey, ByVal path As String, ByVal listview As ListView, ByVal inAll As Boolean)
         Try
-            ' Opening with write access can fail for protected keys, and a missing key yields
-            ' Nothing. Either way the outer Catch reports the message and the remaining values are
-            ' skipped.
-            Dim myRegistry As Microsoft.Win32.RegistryKey = key.OpenSubKey(path, True)
+            ' The key is opened read-only. A missing key yields Nothing; the outer Catch then reports
+            ' the message and the remaining values are skipped.
+            Dim myRegistry As Microsoft.Win32.RegistryKey = key.OpenSubKey(path)
             Dim sk As String
             If inAll = True Then
                 For Each sk In myRegistry.GetSubKeyNames
@@ -417,6 +421,7 @@ Partial Public Class Form1
                 Catch ex As Exception
                 End Try
             Next j
+            myRegistry.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try

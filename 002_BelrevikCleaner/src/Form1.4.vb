@@ -14,25 +14,24 @@ Partial Public Class Form1
     Dim txt As String
 #Region "Реестр"
     ''' <summary>
-    ''' Counts only the values directly under path, while the subkey walk below fills the list view
-    ''' through allKeys. j is UInt16, so past 65535 each increment raises OverflowException, the
-    ''' inner Catch swallows it, and the count stays at 65535.
+    ''' Counts the values under path, and with inAll those of its subkeys too. j is UInt16, so past
+    ''' 65535 each increment raises OverflowException, the inner Catch swallows it, and the count
+    ''' stays at 65535.
     ''' </summary>
     Public Function all_Keys(ByVal key As RegistryKey, ByVal path As String, ByVal listview As ListView, ByVal inAll As Boolean)
         Dim j As UInt16
         Try
             Dim regKey As RegistryKey
             Dim StrSubKey As String
-            ' The key is opened writable. A missing path gives Nothing, and the outer Catch shows
+            ' The key is opened read-only. A missing path gives Nothing, and the outer Catch shows
             ' the resulting error.
-            regKey = key.OpenSubKey(path, True) 'поиск директирии
+            regKey = key.OpenSubKey(path) 'поиск директирии
             If inAll = True Then
                 Dim i As Integer
                 For Each StrSubKey In regKey.GetSubKeyNames
                     Application.DoEvents()
-                    ' Subkeys are handled before this key's own values, so deeper rows appear
-                    ' first in the list.
-                    allKeys(key, path + "\" + StrSubKey, listview, True)
+                    ' Subkeys are counted before this key's own values.
+                    j += all_Keys(key, path + "\" + StrSubKey, listview, True)
                 Next
             End If
             For i = 0 To regKey.ValueCount - 1
@@ -42,6 +41,7 @@ Partial Public Class Form1
 
                 End Try
             Next
+            regKey.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
@@ -51,7 +51,7 @@ Partial Public Class Form1
         Try
             Dim regKey As RegistryKey
             Dim StrSubKey As String
-            regKey = key.OpenSubKey(path, True) 'поиск директирии
+            regKey = key.OpenSubKey(path) 'поиск директирии
             If inAll = True Then
                 Dim i As Integer
                 For Each StrSubKey In regKey.GetSubKeyNames
@@ -61,15 +61,15 @@ Partial Public Class Form1
             End If
             For i = 0 To regKey.ValueCount - 1
                 Try
-                    ' CType to String throws for array data such as binary or multi-string values.
-                    ' The empty Catch drops those rows.
-                    Dim Res() As String = {regKey.GetValueNames(i), CType(regKey.GetValue(regKey.GetValueNames(i)), String), regKey.Name}
+                    ' Convert.ToString also takes array data such as binary or multi-string values.
+                    Dim Res() As String = {regKey.GetValueNames(i), Convert.ToString(regKey.GetValue(regKey.GetValueNames(i))), regKey.Name}
                     Dim Itm As New ListViewItem(Res)
                     listview.Items.Add(Itm)
                 Catch ex As Exception
 
                 End Try
             Next
+            regKey.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
@@ -79,7 +79,7 @@ Partial Public Class Form1
         Try
             Dim regKey As RegistryKey
             Dim StrSubKey As String
-            regKey = key.OpenSubKey(path, True) 'поиск директирии
+            regKey = key.OpenSubKey(path) 'поиск директирии
             If inAll = True Then
                 Dim i As Integer
                 For Each StrSubKey In regKey.GetSubKeyNames
@@ -89,30 +89,33 @@ Partial Public Class Form1
             End If
             For i = 0 To regKey.ValueCount - 1
                 Try
-                    Dim Res() As String = {regKey.GetValueNames(i), CType(regKey.GetValue(regKey.GetValueNames(i)), String), regKey.Name}
+                    Dim Res() As String = {regKey.GetValueNames(i), Convert.ToString(regKey.GetValue(regKey.GetValueNames(i))), regKey.Name}
                     Dim Itm As New ListViewItem(Res)
                     listview.Items.Add(Itm)
                 Catch ex As Exception
 
                 End Try
             Next
+            regKey.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
     End Sub
 
     ''' <summary>
-    ''' Recursion goes through allKeys, so only the top key's values reach txt. txt is a form field
-    ''' that is never cleared, so each file holds everything built since the form was created.
+    ''' Recursion goes through allKeys_, so subkey values reach txt too. txt is a form field that is
+    ''' never cleared, so each file holds everything built since the form was created. A missing key
+    ''' writes nothing.
     ''' </summary>
     Public Sub allKeys_(ByVal key As RegistryKey, ByVal path As String, ByVal listview As ListView, ByVal inAll As Boolean)
-        Dim regKey As RegistryKey = key.OpenSubKey(path, True) 'поиск директирии
+        Dim regKey As RegistryKey = key.OpenSubKey(path) 'поиск директирии
+        If regKey Is Nothing Then Exit Sub
         If inAll = True Then
             Dim StrSubKey As String
             Dim i As Integer
             For Each StrSubKey In regKey.GetSubKeyNames
                 Application.DoEvents()
-                allKeys(key, path + "\" + StrSubKey, listview, True)
+                allKeys_(key, path + "\" + StrSubKey, listview, True)
             Next
         End If
         Dim Res() As String
@@ -123,19 +126,19 @@ Partial Public Class Form1
             txt = txt + vbNewLine + "[" + regKey.Name + "]"
             Dim t As RegistryValueKind = regKey.GetValueKind(regKey.GetValueNames(i))
             If t = RegistryValueKind.DWord Then
-                txt = txt + vbNewLine + """" + regKey.GetValueNames(i) + """" + "=" + "dword:" & regKey.GetValue(regKey.GetValueNames(i))
+                txt = txt + vbNewLine + """" + regKey.GetValueNames(i) + """" + "=" + "dword:" & CInt(regKey.GetValue(regKey.GetValueNames(i))).ToString("x8")
             End If
             If t = RegistryValueKind.ExpandString Then
-                txt = txt + vbNewLine + """" + regKey.GetValueNames(i) + """" + "=" + "hex(2):" & regKey.GetValue(regKey.GetValueNames(i))
+                txt = txt + vbNewLine + """" + regKey.GetValueNames(i) + """" + "=" + "hex(2):" & BitConverter.ToString(Encoding.Unicode.GetBytes(regKey.GetValue(regKey.GetValueNames(i), "", RegistryValueOptions.DoNotExpandEnvironmentNames) & vbNullChar)).Replace("-", ",").ToLower
             End If
             If t = RegistryValueKind.MultiString Then
-                txt = txt + vbNewLine + """" + regKey.GetValueNames(i) + """" + "=" + "hex(7):" + Convert.ToString(regKey.GetValue(regKey.GetValueNames(i)))
+                txt = txt + vbNewLine + """" + regKey.GetValueNames(i) + """" + "=" + "hex(7):" + BitConverter.ToString(Encoding.Unicode.GetBytes(String.Join(vbNullChar, CType(regKey.GetValue(regKey.GetValueNames(i)), String())) & vbNullChar & vbNullChar)).Replace("-", ",").ToLower
             End If
             If t = RegistryValueKind.QWord Then
-                txt = txt + vbNewLine + """" + regKey.GetValueNames(i) + """" + "=" + "hex(b):" & regKey.GetValue(regKey.GetValueNames(i))
+                txt = txt + vbNewLine + """" + regKey.GetValueNames(i) + """" + "=" + "hex(b):" & BitConverter.ToString(BitConverter.GetBytes(CLng(regKey.GetValue(regKey.GetValueNames(i))))).Replace("-", ",").ToLower
             End If
             If t = RegistryValueKind.String Then
-                txt = txt + vbNewLine + """" + regKey.GetValueNames(i) + """" + "=" + """" & regKey.GetValue(regKey.GetValueNames(i)) & """"c
+                txt = txt + vbNewLine + """" + regKey.GetValueNames(i) + """" + "=" + """" & regKey.GetValue(regKey.GetValueNames(i)).ToString.Replace("\", "\\").Replace("""", "\""") & """"c
             End If
             ' Binary values match no branch. They still get a section header and a list row.
             If t = RegistryValueKind.Unknown Then
@@ -144,9 +147,10 @@ Partial Public Class Form1
             Dim Itm As New ListViewItem(Res)
             listview.Items.Add(Itm)
         Next
+        regKey.Close()
         Try
             ' False overwrites the file. Only IOException is caught.
-            Dim SW As New StreamWriter("C:\Users\Syvivik\Desktop\m.reg", False, System.Text.Encoding.UTF8)
+            Dim SW As New StreamWriter(Environment.GetFolderPath(Environment.SpecialFolder.Desktop) & "\m.reg", False, System.Text.Encoding.UTF8)
             SW.WriteLine(txt)
             SW.Flush()
             SW.Close()

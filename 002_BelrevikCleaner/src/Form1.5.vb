@@ -37,16 +37,16 @@ Partial Public Class Form1
                 ' written before this.
                 path = path.Remove(0, 18)
                 ' The key must exist, since OpenSubKey returns Nothing for a missing key and the
-                ' call then throws. Opening with writable True also needs write permission, even
-                ' though the value is only read. GetValueKind throws if the named value is absent.
+                ' call then throws. The key is opened read-only, as the value is only read.
+                ' GetValueKind throws if the named value is absent.
                 ' Kinds not listed below, such as None, add no tag or data line.
-                Select Case Registry.CurrentUser.OpenSubKey(path, True).GetValueKind(keys) ' Determine the key type.
+                Select Case Registry.CurrentUser.OpenSubKey(path).GetValueKind(keys) ' Determine the key type.
                     Case RegistryValueKind.Binary '3
                         belrevik_reg_file += vbNewLine + "!Binary"
                         ' Bytes are written in decimal and joined by commas. bin2 starts as
                         ' Nothing, so no comma goes before the first byte: {1, 255, 16} gives
                         ' "1,255,16". An empty array leaves an empty data line.
-                        Dim bin As Byte() = Registry.CurrentUser.OpenSubKey(path, True).GetValue(keys) : Dim bin2 As String
+                        Dim bin As Byte() = Registry.CurrentUser.OpenSubKey(path).GetValue(keys) : Dim bin2 As String
                         For index = 0 To bin.Count - 1
                             If Not bin2 = Nothing Then bin2 += ","
                             bin2 &= bin(index)
@@ -56,15 +56,15 @@ Partial Public Class Form1
                         belrevik_reg_file += vbNewLine + "!DWord"
                         ' GetValue returns a DWord as a signed Integer, so values above 2147483647
                         ' are written negative: 0xFFFFFFFF comes out as "-1".
-                        belrevik_reg_file &= vbNewLine & Registry.CurrentUser.OpenSubKey(path, True).GetValue(keys)
+                        belrevik_reg_file &= vbNewLine & Registry.CurrentUser.OpenSubKey(path).GetValue(keys)
                     Case RegistryValueKind.ExpandString '2
                         belrevik_reg_file += vbNewLine + "!ExpandString"
                         ' GetValue expands environment references by default, so the expanded text
                         ' is recorded rather than the raw "%NAME%" form.
-                        belrevik_reg_file &= vbNewLine & Registry.CurrentUser.OpenSubKey(path, True).GetValue(keys)
+                        belrevik_reg_file &= vbNewLine & Registry.CurrentUser.OpenSubKey(path).GetValue(keys)
                     Case RegistryValueKind.MultiString '7
                         belrevik_reg_file += vbNewLine + "!MultiString"
-                        Dim muls As Object() = Registry.CurrentUser.OpenSubKey(path, True).GetValue(keys) : Dim mult As String
+                        Dim muls As Object() = Registry.CurrentUser.OpenSubKey(path).GetValue(keys) : Dim mult As String
                         ' Each string becomes its UTF-16 code units in decimal, joined by commas,
                         ' and ends with ";": {"ab", "c"} gives "97,98;99;". With no strings the
                         ' data line is empty.
@@ -73,9 +73,9 @@ Partial Public Class Form1
                                 For index2 = 0 To muls(index).ToString.Length - 1
                                     mult += AscW(muls(index).ToString.Chars(index2)) & ","
                                 Next
-                                ' Drops the comma after the last code of the current string before
-                                ' its ";" is added.
-                                mult = mult.Remove(mult.Length - 1, 1)
+                                ' Drops the comma after the last code of the current string (an empty
+                                ' string has none) before its ";" is added.
+                                If muls(index).ToString.Length > 0 Then mult = mult.Remove(mult.Length - 1, 1)
                                 mult += ";"
                             Next
                         End If
@@ -84,15 +84,15 @@ Partial Public Class Form1
                         belrevik_reg_file += vbNewLine + "!QWord"
                         ' A QWord comes back as a signed Long, so 0xFFFFFFFFFFFFFFFF is written as
                         ' "-1".
-                        belrevik_reg_file &= vbNewLine & Registry.CurrentUser.OpenSubKey(path, True).GetValue(keys)
+                        belrevik_reg_file &= vbNewLine & Registry.CurrentUser.OpenSubKey(path).GetValue(keys)
                     Case RegistryValueKind.String '1
                         belrevik_reg_file += vbNewLine + "!String"
-                        belrevik_reg_file &= vbNewLine & Registry.CurrentUser.OpenSubKey(path, True).GetValue(keys)
+                        belrevik_reg_file &= vbNewLine & Registry.CurrentUser.OpenSubKey(path).GetValue(keys)
                     Case RegistryValueKind.Unknown '0
                         ' The GetValue result is concatenated as it is, with no per-kind
                         ' formatting.
                         belrevik_reg_file += vbNewLine + "!Unknown"
-                        belrevik_reg_file &= vbNewLine & Registry.CurrentUser.OpenSubKey(path, True).GetValue(keys)
+                        belrevik_reg_file &= vbNewLine & Registry.CurrentUser.OpenSubKey(path).GetValue(keys)
                 End Select
             End If
         End If
@@ -105,11 +105,11 @@ Partial Public Class Form1
                 ' Strips "HKEY_CLASSES_ROOT\" (18 characters) so the rest is relative to
                 ' Registry.ClassesRoot.
                 path = path.Remove(0, 18)
-                Select Case Registry.ClassesRoot.OpenSubKey(path, True).GetValueKind(keys) ' Determine the key type.
+                Select Case Registry.ClassesRoot.OpenSubKey(path).GetValueKind(keys) ' Determine the key type.
                     Case RegistryValueKind.Binary '3
                         belrevik_reg_file += vbNewLine + "!Binary"
                         ' Same decimal, comma-joined byte list as the CurrentUser block.
-                        Dim bin As Byte() = Registry.ClassesRoot.OpenSubKey(path, True).GetValue(keys) : Dim bin2 As String
+                        Dim bin As Byte() = Registry.ClassesRoot.OpenSubKey(path).GetValue(keys) : Dim bin2 As String
                         For index = 0 To bin.Count - 1
                             If Not bin2 = Nothing Then bin2 += ","
                             bin2 &= bin(index)
@@ -117,34 +117,34 @@ Partial Public Class Form1
                         belrevik_reg_file += vbNewLine + bin2
                     Case RegistryValueKind.DWord '4
                         belrevik_reg_file += vbNewLine + "!DWord"
-                        belrevik_reg_file &= vbNewLine & Registry.ClassesRoot.OpenSubKey(path, True).GetValue(keys)
+                        belrevik_reg_file &= vbNewLine & Registry.ClassesRoot.OpenSubKey(path).GetValue(keys)
                     Case RegistryValueKind.ExpandString '2
                         belrevik_reg_file += vbNewLine + "!ExpandString"
-                        belrevik_reg_file &= vbNewLine & Registry.ClassesRoot.OpenSubKey(path, True).GetValue(keys)
+                        belrevik_reg_file &= vbNewLine & Registry.ClassesRoot.OpenSubKey(path).GetValue(keys)
                     Case RegistryValueKind.MultiString '7
                         belrevik_reg_file += vbNewLine + "!MultiString"
                         ' Same code-unit encoding as the CurrentUser block: codes joined by
                         ' commas, each string ending in ";".
-                        Dim muls As Object() = Registry.ClassesRoot.OpenSubKey(path, True).GetValue(keys) : Dim mult As String
+                        Dim muls As Object() = Registry.ClassesRoot.OpenSubKey(path).GetValue(keys) : Dim mult As String
                         If muls.Count > 0 Then
                             For index = 0 To muls.Count - 1
                                 For index2 = 0 To muls(index).ToString.Length - 1
                                     mult += AscW(muls(index).ToString.Chars(index2)) & ","
                                 Next
-                                mult = mult.Remove(mult.Length - 1, 1)
+                                If muls(index).ToString.Length > 0 Then mult = mult.Remove(mult.Length - 1, 1)
                                 mult += ";"
                             Next
                         End If
                         belrevik_reg_file += vbNewLine + mult
                     Case RegistryValueKind.QWord '11
                         belrevik_reg_file += vbNewLine + "!QWord"
-                        belrevik_reg_file &= vbNewLine & Registry.ClassesRoot.OpenSubKey(path, True).GetValue(keys)
+                        belrevik_reg_file &= vbNewLine & Registry.ClassesRoot.OpenSubKey(path).GetValue(keys)
                     Case RegistryValueKind.String '1
                         belrevik_reg_file += vbNewLine + "!String"
-                        belrevik_reg_file &= vbNewLine & Registry.ClassesRoot.OpenSubKey(path, True).GetValue(keys)
+                        belrevik_reg_file &= vbNewLine & Registry.ClassesRoot.OpenSubKey(path).GetValue(keys)
                     Case RegistryValueKind.Unknown '0
                         belrevik_reg_file += vbNewLine + "!Unknown"
-                        belrevik_reg_file &= vbNewLine & Registry.ClassesRoot.OpenSubKey(path, True).GetValue(keys)
+                        belrevik_reg_file &= vbNewLine & Registry.ClassesRoot.OpenSubKey(path).GetValue(keys)
                 End Select
             End If
         End If
@@ -156,10 +156,10 @@ Partial Public Class Form1
                 ' Strips "HKEY_CURRENT_CONFIG\" (20 characters) so the rest is relative to
                 ' Registry.CurrentConfig.
                 path = path.Remove(0, 20)
-                Select Case Registry.CurrentConfig.OpenSubKey(path, True).GetValueKind(keys) ' Determine the key type.
+                Select Case Registry.CurrentConfig.OpenSubKey(path).GetValueKind(keys) ' Determine the key type.
                     Case RegistryValueKind.Binary '3
                         belrevik_reg_file += vbNewLine + "!Binary"
-                        Dim bin As Byte() = Registry.CurrentConfig.OpenSubKey(path, True).GetValue(keys) : Dim bin2 As String
+                        Dim bin As Byte() = Registry.CurrentConfig.OpenSubKey(path).GetValue(keys) : Dim bin2 As String
                         For index = 0 To bin.Count - 1
                             If Not bin2 = Nothing Then bin2 += ","
                             bin2 &= bin(index)
@@ -167,32 +167,32 @@ Partial Public Class Form1
                         belrevik_reg_file += vbNewLine + bin2
                     Case RegistryValueKind.DWord '4
                         belrevik_reg_file += vbNewLine + "!DWord"
-                        belrevik_reg_file &= vbNewLine & Registry.CurrentConfig.OpenSubKey(path, True).GetValue(keys)
+                        belrevik_reg_file &= vbNewLine & Registry.CurrentConfig.OpenSubKey(path).GetValue(keys)
                     Case RegistryValueKind.ExpandString '2
                         belrevik_reg_file += vbNewLine + "!ExpandString"
-                        belrevik_reg_file &= vbNewLine & Registry.CurrentConfig.OpenSubKey(path, True).GetValue(keys)
+                        belrevik_reg_file &= vbNewLine & Registry.CurrentConfig.OpenSubKey(path).GetValue(keys)
                     Case RegistryValueKind.MultiString '7
                         belrevik_reg_file += vbNewLine + "!MultiString"
-                        Dim muls As Object() = Registry.CurrentConfig.OpenSubKey(path, True).GetValue(keys) : Dim mult As String
+                        Dim muls As Object() = Registry.CurrentConfig.OpenSubKey(path).GetValue(keys) : Dim mult As String
                         If muls.Count > 0 Then
                             For index = 0 To muls.Count - 1
                                 For index2 = 0 To muls(index).ToString.Length - 1
                                     mult += AscW(muls(index).ToString.Chars(index2)) & ","
                                 Next
-                                mult = mult.Remove(mult.Length - 1, 1)
+                                If muls(index).ToString.Length > 0 Then mult = mult.Remove(mult.Length - 1, 1)
                                 mult += ";"
                             Next
                         End If
                         belrevik_reg_file += vbNewLine + mult
                     Case RegistryValueKind.QWord '11
                         belrevik_reg_file += vbNewLine + "!QWord"
-                        belrevik_reg_file &= vbNewLine & Registry.CurrentConfig.OpenSubKey(path, True).GetValue(keys)
+                        belrevik_reg_file &= vbNewLine & Registry.CurrentConfig.OpenSubKey(path).GetValue(keys)
                     Case RegistryValueKind.String '1
                         belrevik_reg_file += vbNewLine + "!String"
-                        belrevik_reg_file &= vbNewLine & Registry.CurrentConfig.OpenSubKey(path, True).GetValue(keys)
+                        belrevik_reg_file &= vbNewLine & Registry.CurrentConfig.OpenSubKey(path).GetValue(keys)
                     Case RegistryValueKind.Unknown '0
                         belrevik_reg_file += vbNewLine + "!Unknown"
-                        belrevik_reg_file &= vbNewLine & Registry.CurrentConfig.OpenSubKey(path, True).GetValue(keys)
+                        belrevik_reg_file &= vbNewLine & Registry.CurrentConfig.OpenSubKey(path).GetValue(keys)
                 End Select
             End If
         End If
@@ -201,11 +201,12 @@ Partial Public Class Form1
             belrevik_reg_file += vbNewLine + "{" + path + "}"
             belrevik_reg_file += vbNewLine + "[" + keys + "]"
             If keys IsNot Nothing Then
-                path = path.Remove(0, 13)
-                Select Case Registry.DynData.OpenSubKey(path, True).GetValueKind(keys) ' Determine the key type.
+                ' Strips "HKEY_DYN_DATA\" (14 characters).
+                path = path.Remove(0, 14)
+                Select Case Registry.DynData.OpenSubKey(path).GetValueKind(keys) ' Determine the key type.
                     Case RegistryValueKind.Binary '3
                         belrevik_reg_file += vbNewLine + "!Binary"
-                        Dim bin As Byte() = Registry.DynData.OpenSubKey(path, True).GetValue(keys) : Dim bin2 As String
+                        Dim bin As Byte() = Registry.DynData.OpenSubKey(path).GetValue(keys) : Dim bin2 As String
                         For index = 0 To bin.Count - 1
                             If Not bin2 = Nothing Then bin2 += ","
                             bin2 &= bin(index)
@@ -213,32 +214,32 @@ Partial Public Class Form1
                         belrevik_reg_file += vbNewLine + bin2
                     Case RegistryValueKind.DWord '4
                         belrevik_reg_file += vbNewLine + "!DWord"
-                        belrevik_reg_file &= vbNewLine & Registry.DynData.OpenSubKey(path, True).GetValue(keys)
+                        belrevik_reg_file &= vbNewLine & Registry.DynData.OpenSubKey(path).GetValue(keys)
                     Case RegistryValueKind.ExpandString '2
                         belrevik_reg_file += vbNewLine + "!ExpandString"
-                        belrevik_reg_file &= vbNewLine & Registry.DynData.OpenSubKey(path, True).GetValue(keys)
+                        belrevik_reg_file &= vbNewLine & Registry.DynData.OpenSubKey(path).GetValue(keys)
                     Case RegistryValueKind.MultiString '7
                         belrevik_reg_file += vbNewLine + "!MultiString"
-                        Dim muls As Object() = Registry.DynData.OpenSubKey(path, True).GetValue(keys) : Dim mult As String
+                        Dim muls As Object() = Registry.DynData.OpenSubKey(path).GetValue(keys) : Dim mult As String
                         If muls.Count > 0 Then
                             For index = 0 To muls.Count - 1
                                 For index2 = 0 To muls(index).ToString.Length - 1
                                     mult += AscW(muls(index).ToString.Chars(index2)) & ","
                                 Next
-                                mult = mult.Remove(mult.Length - 1, 1)
+                                If muls(index).ToString.Length > 0 Then mult = mult.Remove(mult.Length - 1, 1)
                                 mult += ";"
                             Next
                         End If
                         belrevik_reg_file += vbNewLine + mult
                     Case RegistryValueKind.QWord '11
                         belrevik_reg_file += vbNewLine + "!QWord"
-                        belrevik_reg_file &= vbNewLine & Registry.DynData.OpenSubKey(path, True).GetValue(keys)
+                        belrevik_reg_file &= vbNewLine & Registry.DynData.OpenSubKey(path).GetValue(keys)
                     Case RegistryValueKind.String '1
                         belrevik_reg_file += vbNewLine + "!String"
-                        belrevik_reg_file &= vbNewLine & Registry.DynData.OpenSubKey(path, True).GetValue(keys)
+                        belrevik_reg_file &= vbNewLine & Registry.DynData.OpenSubKey(path).GetValue(keys)
                     Case RegistryValueKind.Unknown '0
                         belrevik_reg_file += vbNewLine + "!Unknown"
-                        belrevik_reg_file &= vbNewLine & Registry.DynData.OpenSubKey(path, True).GetValue(keys)
+                        belrevik_reg_file &= vbNewLine & Registry.DynData.OpenSubKey(path).GetValue(keys)
                 End Select
             End If
         End If
@@ -250,10 +251,10 @@ Partial Public Class Form1
                 ' Strips "HKEY_LOCAL_MACHINE\" (19 characters) so the rest is relative to
                 ' Registry.LocalMachine.
                 path = path.Remove(0, 19)
-                Select Case Registry.LocalMachine.OpenSubKey(path, True).GetValueKind(keys) ' Determine the key type.
+                Select Case Registry.LocalMachine.OpenSubKey(path).GetValueKind(keys) ' Determine the key type.
                     Case RegistryValueKind.Binary '3
                         belrevik_reg_file += vbNewLine + "!Binary"
-                        Dim bin As Byte() = Registry.LocalMachine.OpenSubKey(path, True).GetValue(keys) : Dim bin2 As String
+                        Dim bin As Byte() = Registry.LocalMachine.OpenSubKey(path).GetValue(keys) : Dim bin2 As String
                         For index = 0 To bin.Count - 1
                             If Not bin2 = Nothing Then bin2 += ","
                             bin2 &= bin(index)
@@ -263,33 +264,33 @@ Partial Public Class Form1
                         belrevik_reg_file += vbNewLine + "!DWord"
                         ' DWord values above 2147483647 appear negative here too, since GetValue
                         ' returns a signed Integer.
-                        belrevik_reg_file &= vbNewLine & Registry.LocalMachine.OpenSubKey(path, True).GetValue(keys)
+                        belrevik_reg_file &= vbNewLine & Registry.LocalMachine.OpenSubKey(path).GetValue(keys)
                     Case RegistryValueKind.ExpandString '2
                         belrevik_reg_file += vbNewLine + "!ExpandString"
                         ' The expanded text is recorded here as well, not the raw "%NAME%" form.
-                        belrevik_reg_file &= vbNewLine & Registry.LocalMachine.OpenSubKey(path, True).GetValue(keys)
+                        belrevik_reg_file &= vbNewLine & Registry.LocalMachine.OpenSubKey(path).GetValue(keys)
                     Case RegistryValueKind.MultiString '7
                         belrevik_reg_file += vbNewLine + "!MultiString"
-                        Dim muls As Object() = Registry.LocalMachine.OpenSubKey(path, True).GetValue(keys) : Dim mult As String
+                        Dim muls As Object() = Registry.LocalMachine.OpenSubKey(path).GetValue(keys) : Dim mult As String
                         If muls.Count > 0 Then
                             For index = 0 To muls.Count - 1
                                 For index2 = 0 To muls(index).ToString.Length - 1
                                     mult += AscW(muls(index).ToString.Chars(index2)) & ","
                                 Next
-                                mult = mult.Remove(mult.Length - 1, 1)
+                                If muls(index).ToString.Length > 0 Then mult = mult.Remove(mult.Length - 1, 1)
                                 mult += ";"
                             Next
                         End If
                         belrevik_reg_file += vbNewLine + mult
                     Case RegistryValueKind.QWord '11
                         belrevik_reg_file += vbNewLine + "!QWord"
-                        belrevik_reg_file &= vbNewLine & Registry.LocalMachine.OpenSubKey(path, True).GetValue(keys)
+                        belrevik_reg_file &= vbNewLine & Registry.LocalMachine.OpenSubKey(path).GetValue(keys)
                     Case RegistryValueKind.String '1
                         belrevik_reg_file += vbNewLine + "!String"
-                        belrevik_reg_file &= vbNewLine & Registry.LocalMachine.OpenSubKey(path, True).GetValue(keys)
+                        belrevik_reg_file &= vbNewLine & Registry.LocalMachine.OpenSubKey(path).GetValue(keys)
                     Case RegistryValueKind.Unknown '0
                         belrevik_reg_file += vbNewLine + "!Unknown"
-                        belrevik_reg_file &= vbNewLine & Registry.LocalMachine.OpenSubKey(path, True).GetValue(keys)
+                        belrevik_reg_file &= vbNewLine & Registry.LocalMachine.OpenSubKey(path).GetValue(keys)
                 End Select
             End If
         End If
@@ -298,11 +299,12 @@ Partial Public Class Form1
             belrevik_reg_file += vbNewLine + "{" + path + "}"
             belrevik_reg_file += vbNewLine + "[" + keys + "]"
             If keys IsNot Nothing Then
-                path = path.Remove(0, 21)
-                Select Case Registry.PerformanceData.OpenSubKey(path, True).GetValueKind(keys) ' Determine the key type.
+                ' Strips "HKEY_PERFORMANCE_DATA\" (22 characters).
+                path = path.Remove(0, 22)
+                Select Case Registry.PerformanceData.OpenSubKey(path).GetValueKind(keys) ' Determine the key type.
                     Case RegistryValueKind.Binary '3
                         belrevik_reg_file += vbNewLine + "!Binary"
-                        Dim bin As Byte() = Registry.PerformanceData.OpenSubKey(path, True).GetValue(keys) : Dim bin2 As String
+                        Dim bin As Byte() = Registry.PerformanceData.OpenSubKey(path).GetValue(keys) : Dim bin2 As String
                         For index = 0 To bin.Count - 1
                             If Not bin2 = Nothing Then bin2 += ","
                             bin2 &= bin(index)
@@ -310,32 +312,32 @@ Partial Public Class Form1
                         belrevik_reg_file += vbNewLine + bin2
                     Case RegistryValueKind.DWord '4
                         belrevik_reg_file += vbNewLine + "!DWord"
-                        belrevik_reg_file &= vbNewLine & Registry.PerformanceData.OpenSubKey(path, True).GetValue(keys)
+                        belrevik_reg_file &= vbNewLine & Registry.PerformanceData.OpenSubKey(path).GetValue(keys)
                     Case RegistryValueKind.ExpandString '2
                         belrevik_reg_file += vbNewLine + "!ExpandString"
-                        belrevik_reg_file &= vbNewLine & Registry.PerformanceData.OpenSubKey(path, True).GetValue(keys)
+                        belrevik_reg_file &= vbNewLine & Registry.PerformanceData.OpenSubKey(path).GetValue(keys)
                     Case RegistryValueKind.MultiString '7
                         belrevik_reg_file += vbNewLine + "!MultiString"
-                        Dim muls As Object() = Registry.PerformanceData.OpenSubKey(path, True).GetValue(keys) : Dim mult As String
+                        Dim muls As Object() = Registry.PerformanceData.OpenSubKey(path).GetValue(keys) : Dim mult As String
                         If muls.Count > 0 Then
                             For index = 0 To muls.Count - 1
                                 For index2 = 0 To muls(index).ToString.Length - 1
                                     mult += AscW(muls(index).ToString.Chars(index2)) & ","
                                 Next
-                                mult = mult.Remove(mult.Length - 1, 1)
+                                If muls(index).ToString.Length > 0 Then mult = mult.Remove(mult.Length - 1, 1)
                                 mult += ";"
                             Next
                         End If
                         belrevik_reg_file += vbNewLine + mult
                     Case RegistryValueKind.QWord '11
                         belrevik_reg_file += vbNewLine + "!QWord"
-                        belrevik_reg_file &= vbNewLine & Registry.PerformanceData.OpenSubKey(path, True).GetValue(keys)
+                        belrevik_reg_file &= vbNewLine & Registry.PerformanceData.OpenSubKey(path).GetValue(keys)
                     Case RegistryValueKind.String '1
                         belrevik_reg_file += vbNewLine + "!String"
-                        belrevik_reg_file &= vbNewLine & Registry.PerformanceData.OpenSubKey(path, True).GetValue(keys)
+                        belrevik_reg_file &= vbNewLine & Registry.PerformanceData.OpenSubKey(path).GetValue(keys)
                     Case RegistryValueKind.Unknown '0
                         belrevik_reg_file += vbNewLine + "!Unknown"
-                        belrevik_reg_file &= vbNewLine & Registry.PerformanceData.OpenSubKey(path, True).GetValue(keys)
+                        belrevik_reg_file &= vbNewLine & Registry.PerformanceData.OpenSubKey(path).GetValue(keys)
                 End Select
             End If
         End If
@@ -346,10 +348,10 @@ Partial Public Class Form1
             If keys IsNot Nothing Then
                 ' Strips "HKEY_USERS\" (11 characters) so the rest is relative to Registry.Users.
                 path = path.Remove(0, 11)
-                Select Case Registry.Users.OpenSubKey(path, True).GetValueKind(keys) ' Determine the key type.
+                Select Case Registry.Users.OpenSubKey(path).GetValueKind(keys) ' Determine the key type.
                     Case RegistryValueKind.Binary '3
                         belrevik_reg_file += vbNewLine + "!Binary"
-                        Dim bin As Byte() = Registry.Users.OpenSubKey(path, True).GetValue(keys) : Dim bin2 As String
+                        Dim bin As Byte() = Registry.Users.OpenSubKey(path).GetValue(keys) : Dim bin2 As String
                         For index = 0 To bin.Count - 1
                             If Not bin2 = Nothing Then bin2 += ","
                             bin2 &= bin(index)
@@ -357,32 +359,32 @@ Partial Public Class Form1
                         belrevik_reg_file += vbNewLine + bin2
                     Case RegistryValueKind.DWord '4
                         belrevik_reg_file += vbNewLine + "!DWord"
-                        belrevik_reg_file &= vbNewLine & Registry.Users.OpenSubKey(path, True).GetValue(keys)
+                        belrevik_reg_file &= vbNewLine & Registry.Users.OpenSubKey(path).GetValue(keys)
                     Case RegistryValueKind.ExpandString '2
                         belrevik_reg_file += vbNewLine + "!ExpandString"
-                        belrevik_reg_file &= vbNewLine & Registry.Users.OpenSubKey(path, True).GetValue(keys)
+                        belrevik_reg_file &= vbNewLine & Registry.Users.OpenSubKey(path).GetValue(keys)
                     Case RegistryValueKind.MultiString '7
                         belrevik_reg_file += vbNewLine + "!MultiString"
-                        Dim muls As Object() = Registry.Users.OpenSubKey(path, True).GetValue(keys) : Dim mult As String
+                        Dim muls As Object() = Registry.Users.OpenSubKey(path).GetValue(keys) : Dim mult As String
                         If muls.Count > 0 Then
                             For index = 0 To muls.Count - 1
                                 For index2 = 0 To muls(index).ToString.Length - 1
                                     mult += AscW(muls(index).ToString.Chars(index2)) & ","
                                 Next
-                                mult = mult.Remove(mult.Length - 1, 1)
+                                If muls(index).ToString.Length > 0 Then mult = mult.Remove(mult.Length - 1, 1)
                                 mult += ";"
                             Next
                         End If
                         belrevik_reg_file += vbNewLine + mult
                     Case RegistryValueKind.QWord '11
                         belrevik_reg_file += vbNewLine + "!QWord"
-                        belrevik_reg_file &= vbNewLine & Registry.Users.OpenSubKey(path, True).GetValue(keys)
+                        belrevik_reg_file &= vbNewLine & Registry.Users.OpenSubKey(path).GetValue(keys)
                     Case RegistryValueKind.String '1
                         belrevik_reg_file += vbNewLine + "!String"
-                        belrevik_reg_file &= vbNewLine & Registry.Users.OpenSubKey(path, True).GetValue(keys)
+                        belrevik_reg_file &= vbNewLine & Registry.Users.OpenSubKey(path).GetValue(keys)
                     Case RegistryValueKind.Unknown '0
                         belrevik_reg_file += vbNewLine + "!Unknown"
-                        belrevik_reg_file &= vbNewLine & Registry.Users.OpenSubKey(path, True).GetValue(keys)
+                        belrevik_reg_file &= vbNewLine & Registry.Users.OpenSubKey(path).GetValue(keys)
                 End Select
             End If
         End If

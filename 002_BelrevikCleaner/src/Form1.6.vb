@@ -181,8 +181,10 @@ Partial Public Class Form1
                     Case RegistryValueKind.Binary
                         Registry.SetValue(key, name, lines(n).Split({","c}, StringSplitOptions.RemoveEmptyEntries).Select(Function(b) CByte(b)).ToArray(), kind)
                     Case RegistryValueKind.MultiString
-                        Dim strings As String() = lines(n).Split({";"c}, StringSplitOptions.RemoveEmptyEntries).Select(
-                            Function(s) New String(s.Split(","c).Select(Function(c) ChrW(CInt(c))).ToArray())).ToArray()
+                        ' Each string ends in ";", so the piece after the last one is dropped; an empty string stays.
+                        Dim parts As String() = lines(n).Split(";"c)
+                        Dim strings As String() = parts.Take(parts.Length - 1).Select(
+                            Function(s) New String(s.Split({","c}, StringSplitOptions.RemoveEmptyEntries).Select(Function(c) ChrW(CInt(c))).ToArray())).ToArray()
                         Registry.SetValue(key, name, strings, kind)
                     Case RegistryValueKind.DWord
                         Registry.SetValue(key, name, CInt(lines(n)), kind)

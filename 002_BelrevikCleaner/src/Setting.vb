@@ -27,9 +27,11 @@ Public Class Setting
 
             Button2.Text = Form1.lang(31)
 
+            ' The button is off until backups are found, which keeps Button1_Click from indexing an
+            ' empty file list or listing a missing folder.
+            Button1.Enabled = False
             Dim FOLDER As String() = System.IO.Directory.GetFiles(System.Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\" & "Belrevik\Registry backup")
-            ' Disabling the button here keeps Button1_Click from indexing an empty file list.
-            If FOLDER.Count = 0 Then Button1.Enabled = False
+            If FOLDER.Count > 0 Then Button1.Enabled = True
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)

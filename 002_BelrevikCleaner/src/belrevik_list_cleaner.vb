@@ -63,7 +63,7 @@ Public Class Belrevik_list_cleaner
             text_name.Dock = DockStyle.Top
             MyClass.Controls.Add(text_name)
         Catch ex As Exception
-            MsgBox("error program list load")
+            MsgBox("error program list load" & vbNewLine & ex.Message)
         End Try
     End Sub
 

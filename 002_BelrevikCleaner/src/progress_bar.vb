@@ -41,6 +41,7 @@ Public Class progress_bar
 
         lbl.Tag = value
 
+        If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
         If value = 0 Then
             PictureBox1.Image = Nothing
         Else
