@@ -53,10 +53,10 @@ Public Class Form2
         Controls.AddRange(New Control() {Button1, Button2})
         ComboBox1.Items.AddRange(New Object() {language(20).Trim, language(21).Trim, language(22).Trim})
 
-        TextBox1.Text = Registry.GetValue(key, "Filter", "*.*")
-        NumericUpDown1.Value = Registry.GetValue(key, "Round", 2)
-        ComboBox1.SelectedIndex = Math.Max(0, Array.IndexOf(units, CInt(Registry.GetValue(key, "Size", 1024))))
-        NumericUpDown2.Value = Registry.GetValue(key, "Size file max", 4 * 1024)
+        TextBox1.Text = If(Registry.GetValue(key, "Filter", "*.*"), "*.*")
+        NumericUpDown1.Value = If(Registry.GetValue(key, "Round", 2), 2)
+        ComboBox1.SelectedIndex = Math.Max(0, Array.IndexOf(units, CInt(If(Registry.GetValue(key, "Size", 1024), 1024))))
+        NumericUpDown2.Value = If(Registry.GetValue(key, "Size file max", 4 * 1024), 4 * 1024)
         CheckBox1.Checked = Registry.GetValue(key, "Only the same name", 0) = 1
         CheckBox2.Checked = Registry.GetValue(key, "Only the same format", 0) = 1
         CheckBox3.Checked = Registry.GetValue(key, "Mark duplicate files", 0) = 1

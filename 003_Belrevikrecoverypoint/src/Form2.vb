@@ -54,9 +54,9 @@ Public Class Form2
             ComboBox2.Items.Add(language(line))
         Next
 
-        TextBox1.Text = Registry.GetValue(key, "Description", "Belrevik recovery point")
-        ComboBox1.SelectedIndex = Math.Max(0, Array.IndexOf(point_types, CInt(Registry.GetValue(key, "Restore Point Type", 18))))
-        ComboBox2.SelectedIndex = Math.Max(0, Array.IndexOf(event_types, CInt(Registry.GetValue(key, "Event Type", 100))))
+        TextBox1.Text = If(Registry.GetValue(key, "Description", "Belrevik recovery point"), "Belrevik recovery point")
+        ComboBox1.SelectedIndex = Math.Max(0, Array.IndexOf(point_types, CInt(If(Registry.GetValue(key, "Restore Point Type", 18), 18))))
+        ComboBox2.SelectedIndex = Math.Max(0, Array.IndexOf(event_types, CInt(If(Registry.GetValue(key, "Event Type", 100), 100))))
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
