@@ -22,7 +22,7 @@ Public Class DuplicateFilesTests
     Private Sub Scan()
         File.Delete(Application.LocalUserAppDataPath & "\Belrevik Search for duplicate files")
         f.ListView1.Items.Clear()
-        f.all_folder(dir, True)
+        f.scan_folder(dir, True)
         f.Button4.Enabled = True
     End Sub
 
@@ -132,7 +132,7 @@ Public Class DuplicateFilesTests
         Plant("b.txt", "same")
         f.Button2.Enabled = True
         f.Button2.PerformClick()
-        f.all_folder(dir, True)
+        f.scan_folder(dir, True)
         Assert.Equal(0, f.ListView1.Items.Count)
         Assert.Equal(f.language_files(30), f.Label1.Text)
     End Sub

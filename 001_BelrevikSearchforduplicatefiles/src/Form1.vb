@@ -1,6 +1,6 @@
 Public Class Form1
     'переменная для остановки сканирования
-    Public x_stop As Boolean
+    Public stop_scan As Boolean
     Public file_size As Long
     Public only_the_same_format As Boolean
     Public only_the_same_name As Boolean
@@ -11,26 +11,26 @@ Public Class Form1
     ''' <summary>
     ''' Decimal places for the size column.
     ''' </summary>
-    Public r_ound As Integer
+    Public round_digits As Integer
     ''' <summary>
     ''' Divisor for the size column: 1, 1024 or 1024 * 1024, matching the unit strings chosen in
     ''' Form1_Load.
     ''' </summary>
-    Public kb_mb_gb As Integer
-    Public rasmer_kb_mb_gb As String
-    Private begining_times As Integer
-    Private contex As New ContextMenuStrip
+    Public size_divisor As Integer
+    Public size_unit As String
+    Private scan_start_time As Integer
+    Private context_menu As New ContextMenuStrip
     Private Mark_duplicate_files As Boolean
     ''' <summary>
     ''' True while a scan runs; FormClosing asks for confirmation only then.
     ''' </summary>
-    Private startid_chicl As Boolean
+    Private scan_running As Boolean
     Private show_errors_md5 As Boolean
     Public language_files() As String
     ''' <summary>
     ''' Set when the current group gains a duplicate, and cleared once the group's own row is added.
     ''' </summary>
-    Private File_add As Boolean
+    Private duplicate_added As Boolean
 
     ''' <summary>
     ''' The defaults set here are replaced by registry values in Form1_Load. The exception is
@@ -38,18 +38,18 @@ Public Class Form1
     ''' </summary>
     Sub New()
 
-        x_stop = False
+        stop_scan = False
         ' размер файла по умолчанию
         file_size = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik Search for duplicate files", "Size file max", 4 * 1024), 4 * 1024)
         'фильтр по формату и имени
         only_the_same_format = True
         only_the_same_name = True
         filters = {"*.*"}
-        r_ound = 2
-        kb_mb_gb = 1024
-        rasmer_kb_mb_gb = " Кб"
+        round_digits = 2
+        size_divisor = 1024
+        size_unit = " Кб"
         Mark_duplicate_files = False
-        startid_chicl = False
+        scan_running = False
         show_errors_md5 = False
         ' Это обязательный вызов.
         InitializeComponent()
@@ -57,11 +57,11 @@ Public Class Form1
     End Sub
     'запуск сканирования
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        Dim Fd As New FolderBrowserDialog
-        Fd.ShowNewFolderButton = False
-        If Fd.ShowDialog = Windows.Forms.DialogResult.OK Then
-            x_stop = False
-            startid_chicl = True
+        Dim dialog As New FolderBrowserDialog
+        dialog.ShowNewFolderButton = False
+        If dialog.ShowDialog = Windows.Forms.DialogResult.OK Then
+            stop_scan = False
+            scan_running = True
             With Me
                 .Label1.Text = ""
                 .Label2.Text = ""
@@ -76,32 +76,32 @@ Public Class Form1
                 .Button5.Enabled = False
             End With
             Label1.Text = language_files(0)
-            begining_times = Environment.TickCount
+            scan_start_time = Environment.TickCount
             directory_count = 0
             files_count = 0
-            ' mass_save appends to this file, so it is deleted before the scan. Otherwise paths
+            ' save_file_list appends to this file, so it is deleted before the scan. Otherwise paths
             ' from the previous run would be compared again.
             If IO.File.Exists(Application.LocalUserAppDataPath & "\Belrevik Search for duplicate files") = True Then IO.File.Delete(Application.LocalUserAppDataPath & "\Belrevik Search for duplicate files")
 
             ListView1.Items.Clear()
-            all_folder(Fd.SelectedPath, True)
+            scan_folder(dialog.SelectedPath, True)
             ' Under Mono the scan's DoEvents takes the quit that closing the window posts. It is posted again, with
             ' no main form, since Mono posts it to the main form's window, which is gone.
             If IsDisposed Then My.Application.ApplicationContext.MainForm = Nothing : Application.Exit() : Exit Sub
             If IO.File.Exists(Application.LocalUserAppDataPath & "\Belrevik Search for duplicate files") = True Then IO.File.Delete(Application.LocalUserAppDataPath & "\Belrevik Search for duplicate files")
-            Label6.Text = language_files(1) & " " & times_Function(Convert.ToUInt32(Environment.TickCount - begining_times))
+            Label6.Text = language_files(1) & " " & format_time(Convert.ToUInt32(Environment.TickCount - scan_start_time))
 
             Button4.Enabled = True
             Button2.Enabled = False
             Button5.Enabled = True
-            startid_chicl = False
+            scan_running = False
             MsgBox(language_files(2) & " " & ListView1.Items.Count & vbNewLine & Label6.Text, MsgBoxStyle.Information)
         End If
         Label1.Text = ""
 
     End Sub
     'формирование строки с временем сканирования
-    Private Function times_Function(ByVal times As UInt32)
+    Private Function format_time(ByVal times As UInt32)
         ' Under a minute the text is fractional seconds, so 12345 ms gives 12.345. Otherwise
         ' 125400 ms gives 2 minutes, 5 seconds and 400 ms.
         If times < 60000 Then
@@ -116,19 +116,19 @@ Public Class Form1
                 Minutes += 1
                 seconds -= 60
             End While
-            Return CUInt(Minutes) & " " & language_files(4) & " " & CUInt(seconds) & " " & language_files(3) & " " & CUInt(mm) & " " & language_files(5)
+            Return Minutes & " " & language_files(4) & " " & seconds & " " & language_files(3) & " " & mm & " " & language_files(5)
         End If
     End Function
     'сохранение имён файлов
-    Private Sub mass_save(ByVal str() As String)
+    Private Sub save_file_list(ByVal paths() As String)
         Try
 
             ' Opened in append mode, one path per line. A write failure closes the form.
-            Dim FD As New IO.StreamWriter(Application.LocalUserAppDataPath & "\Belrevik Search for duplicate files", True)
-            For I As Integer = 0 To str.Count - 1
-                FD.Write(str(I) & vbNewLine)
+            Dim writer As New IO.StreamWriter(Application.LocalUserAppDataPath & "\Belrevik Search for duplicate files", True)
+            For I As Integer = 0 To paths.Count - 1
+                writer.Write(paths(I) & vbNewLine)
             Next
-            FD.Close()
+            writer.Close()
         Catch ex As Exception
             MsgBox(ex.Message & vbNewLine & "errors write file 0x4", MsgBoxStyle.Critical)
             Me.Close()
@@ -143,63 +143,62 @@ Public Class Form1
     ''' top-level call passes result True, so hashing and comparison run once, after the whole tree
     ''' is listed.
     ''' </summary>
-    Public Sub all_folder(ByVal path As String, ByVal result As Boolean)
-        Dim FD As String()
-        Dim FP As String()
+    Public Sub scan_folder(ByVal path As String, ByVal result As Boolean)
+        Dim subfolders As String()
+        Dim found_files As String()
         Try
 
-            If x_stop = True Then Exit Sub
-            Dim dr As New IO.DirectoryInfo(path)
+            If stop_scan = True Then Exit Sub
+            Dim folder_info As New IO.DirectoryInfo(path)
             ' GetAccessControl throws for a folder whose security data can't be read. The Catch
             ' below then skips that folder and everything under it. It is read on Windows only: Mono
             ' does not support it.
-            If Environment.OSVersion.Platform <> PlatformID.Win32NT OrElse dr.GetAccessControl().AccessRightType.IsNotPublic = False Then
+            If Environment.OSVersion.Platform <> PlatformID.Win32NT OrElse folder_info.GetAccessControl().AccessRightType.IsNotPublic = False Then
                 'выбираем файлы по фильтрам
                 For I As Integer = 0 To filters.Count - 1
                     ' A trailing or doubled ";" in the saved filter yields empty entries, which
                     ' are skipped.
                     If filters(I) = "" Then Continue For
-                    FP = IO.Directory.GetFiles(path, filters(I))
-                    mass_save(FP)
-                    files_count += FP.Count
+                    found_files = IO.Directory.GetFiles(path, filters(I))
+                    save_file_list(found_files)
+                    files_count += found_files.Count
                 Next
 
-                FD = IO.Directory.GetDirectories(path)
-                directory_count += FD.Count
+                subfolders = IO.Directory.GetDirectories(path)
+                directory_count += subfolders.Count
                 Label2.Text = language_files(6) & " " & directory_count
                 Label3.Text = language_files(7) & " " & files_count
-                For Each strb In FD
-                    Dim str As String = strb
+                For Each subfolder In subfolders
                     ' The scan runs on the UI thread. DoEvents lets the stop button and the close
-                    ' prompt set x_stop, and the checks in this method then act on it.
+                    ' prompt set stop_scan, and the checks in this method then act on it.
                     Application.DoEvents()
-                    all_folder(str, False)
+                    scan_folder(subfolder, False)
                 Next
             End If
         Catch ex As Exception
 
         End Try
         ' After a stop, the comparison phase is skipped and each recursion level returns here.
-        If x_stop = True Then Exit Sub
+        If stop_scan = True Then Exit Sub
         If result = True Then
 
             Label1.Text = language_files(8)
 
-            Dim mass_file() As String = IO.File.ReadAllLines(Application.LocalUserAppDataPath & "\Belrevik Search for duplicate files")
-            ' Indexed like mass_file, so g and l address both arrays. Files over file_size are not
+            Dim file_list() As String = IO.File.ReadAllLines(Application.LocalUserAppDataPath & "\Belrevik Search for duplicate files")
+            ' Indexed like file_list, so g and l address both arrays. Files over file_size are not
             ' hashed and keep Nothing here.
-            Dim mass_md5(mass_file.Count) As String
+            Dim md5_list(file_list.Count) As String
             'создаём базу MD5
-            For I As Integer = 0 To mass_file.Count - 1
-                If x_stop = True Then Exit Sub
-                Dim fs As New IO.FileInfo(mass_file(I))
+            For I As Integer = 0 To file_list.Count - 1
+                If stop_scan = True Then Exit Sub
+                Dim file_info As New IO.FileInfo(file_list(I))
                 ' file_size is compared directly with the length in bytes. With the default 4 *
                 ' 1024, a 5,000-byte file is neither hashed nor grouped.
-                If fs.Length <= file_size Then
+                If file_info.Length <= file_size Then
 
                     Try
-                        mass_md5(I) = MD5_SuM2(mass_file(I))
-                        Label4.Text = language_files(9) & " " & I & " " & language_files(10) & " " & mass_file.Count & " " & language_files(11)
+                        md5_list(I) = file_md5(file_list(I))
+                        Label4.Text = language_files(9) & " " & I & " " & language_files(10) & " " & file_list.Count & " " & language_files(11)
                         Application.DoEvents()
                     Catch ex As Exception
                     End Try
@@ -209,84 +208,81 @@ Public Class Form1
             Label1.Text = language_files(12)
             ' Every file is compared with every other, so 1,000 files mean up to about a million
             ' inner iterations, each calling DoEvents.
-            For g As Integer = 0 To mass_file.Count - 1
+            For g As Integer = 0 To file_list.Count - 1
                 Try
-                    If x_stop = True Then Exit Sub
-                    Label4.Text = language_files(13) & " " & g + 1 & "  " & language_files(10) & " " & mass_file.Count
+                    If stop_scan = True Then Exit Sub
+                    Label4.Text = language_files(13) & " " & g + 1 & "  " & language_files(10) & " " & file_list.Count
 
-                    If mass_file(g) <> Nothing Then
-                        Dim Fl1 As New IO.FileInfo(mass_file(g))
+                    If file_list(g) <> Nothing Then
+                        Dim group_file As New IO.FileInfo(file_list(g))
 
-                        If Fl1.Length <= file_size Then
-                            Dim Search As Boolean = False
+                        If group_file.Length <= file_size Then
+                            Dim rule_applied As Boolean = False
                             Dim group As New ListViewGroup
-                            group.Header = mass_file(g)
+                            group.Header = file_list(g)
                             ' A group is created for every file within the size limit, whether or
                             ' not a duplicate turns up.
                             ListView1.Groups.Add(group)
 
-                            For l As Integer = 0 To mass_file.Count - 1
-                                If x_stop = True Then Exit Sub
+                            For l As Integer = 0 To file_list.Count - 1
+                                If stop_scan = True Then Exit Sub
                                 Application.DoEvents()
 
-                                Label5.Text = mass_file(g)
+                                Label5.Text = file_list(g)
                                 ' Paths are compared as strings, so a file is never matched with
                                 ' itself.
-                                If mass_file(g) <> mass_file(l) Then
-                                    If mass_file(l) <> Nothing Then
-                                        Dim Fl2 As New IO.FileInfo(mass_file(l))
+                                If file_list(g) <> file_list(l) Then
+                                    If file_list(l) <> Nothing Then
+                                        Dim other_file As New IO.FileInfo(file_list(l))
                                         ' And binds tighter than Or, so this holds whenever
                                         ' only_the_same_name is True, whatever
                                         ' only_the_same_format is.
                                         If only_the_same_format = True And only_the_same_name = True Or only_the_same_name = True Then
-                                            If Fl1.Name = Fl2.Name Then
-                                                Dim f As Boolean = MD5_boolean(mass_md5(g), mass_md5(l))
-                                                If f = True Then
+                                            If group_file.Name = other_file.Name Then
+                                                If md5_match(md5_list(g), md5_list(l)) Then
                                                     ' Columns are name, full path, extension, size and
                                                     ' checksum. Button4 and the context menu read the
                                                     ' full path from SubItems(1). For example, 1,536
-                                                    ' bytes with kb_mb_gb 1024 and r_ound 2 gives 1.5
+                                                    ' bytes with size_divisor 1024 and round_digits 2 gives 1.5
                                                     ' plus the unit.
-                                                    Dim files() As String = {name_folder(mass_file(l)), mass_file(l), Fl1.Extension, Math.Round(Fl1.Length / kb_mb_gb, r_ound) & rasmer_kb_mb_gb, mass_md5(g)}
+                                                    Dim files() As String = {file_name(file_list(l)), file_list(l), group_file.Extension, Math.Round(group_file.Length / size_divisor, round_digits) & size_unit, md5_list(g)}
                                                     Dim lstitem As New ListViewItem(files, group)
                                                     If Mark_duplicate_files = True Then lstitem.Checked = True
                                                     ListView1.Items.Add(lstitem)
-                                                    mass_file(l) = Nothing
-                                                    File_add = True
+                                                    file_list(l) = Nothing
+                                                    duplicate_added = True
                                                 End If
-                                                Search = True
+                                                rule_applied = True
 
                                             End If
                                         End If
-                                        If Search = False Then
+                                        If rule_applied = False Then
                                             If only_the_same_format = True And only_the_same_name = False Then
-                                                If Fl1.Extension = Fl2.Extension Then
-                                                    Dim f As Boolean = MD5_boolean(mass_md5(g), mass_md5(l))
-                                                    If f = True Then
-                                                        Dim files() As String = {name_folder(mass_file(l)), mass_file(l), Fl1.Extension, Math.Round(Fl1.Length / kb_mb_gb, r_ound) & rasmer_kb_mb_gb, mass_md5(g)}
+                                                If group_file.Extension = other_file.Extension Then
+                                                    If md5_match(md5_list(g), md5_list(l)) Then
+                                                        Dim files() As String = {file_name(file_list(l)), file_list(l), group_file.Extension, Math.Round(group_file.Length / size_divisor, round_digits) & size_unit, md5_list(g)}
                                                         Dim lstitem As New ListViewItem(files, group)
                                                         If Mark_duplicate_files = True Then lstitem.Checked = True
                                                         ListView1.Items.Add(lstitem)
-                                                        mass_file(l) = Nothing
-                                                        File_add = True
+                                                        file_list(l) = Nothing
+                                                        duplicate_added = True
 
                                                     End If
                                                 End If
-                                                Search = True
+                                                rule_applied = True
                                             End If
                                         End If
-                                        If Search = False Then
+                                        If rule_applied = False Then
                                             If only_the_same_format = False And only_the_same_name = False Then
-                                                Dim f As Boolean = MD5_boolean(mass_md5(g), mass_md5(l))
-                                                If f = True Then
-                                                    Dim files() As String = {name_folder(mass_file(l)), mass_file(l), Fl1.Extension, Math.Round(Fl1.Length / kb_mb_gb, r_ound) & rasmer_kb_mb_gb, mass_md5(g)}
+                                                If md5_match(md5_list(g), md5_list(l)) Then
+                                                    Dim files() As String = {file_name(file_list(l)), file_list(l), group_file.Extension, Math.Round(group_file.Length / size_divisor, round_digits) & size_unit, md5_list(g)}
                                                     Dim lstitem As New ListViewItem(files, group)
                                                     If Mark_duplicate_files = True Then lstitem.Checked = True
                                                     ListView1.Items.Add(lstitem)
-                                                    mass_file(l) = Nothing
-                                                    File_add = True
+                                                    file_list(l) = Nothing
+                                                    duplicate_added = True
                                                 End If
-                                                Search = True
+                                                rule_applied = True
 
                                             End If
                                         End If
@@ -294,22 +290,22 @@ Public Class Form1
                                 End If
                                 ' Reset for each candidate, so every candidate is tested against
                                 ' the rules afresh.
-                                Search = False
+                                rule_applied = False
                             Next
 
                             ' The group's own file is added last and unchecked, so one copy in
                             ' each group stays unmarked even when duplicates are marked
                             ' automatically.
-                            If File_add = True Then
-                                Dim files() As String = {name_folder(mass_file(g)), mass_file(g), Fl1.Extension, Math.Round(Fl1.Length / kb_mb_gb, r_ound) & rasmer_kb_mb_gb, mass_md5(g)}
+                            If duplicate_added = True Then
+                                Dim files() As String = {file_name(file_list(g)), file_list(g), group_file.Extension, Math.Round(group_file.Length / size_divisor, round_digits) & size_unit, md5_list(g)}
                                 Dim lstitem As New ListViewItem(files, group)
                                 lstitem.Checked = False
                                 ListView1.Items.Add(lstitem)
-                                File_add = False
+                                duplicate_added = False
                             End If
                             ' Clearing the processed path, like each matched one above, makes the checks
                             ' above skip it, both as a later group head and as a candidate in later groups.
-                            mass_file(g) = Nothing
+                            file_list(g) = Nothing
                         End If
                     End If
                 Catch ex As Exception
@@ -319,10 +315,9 @@ Public Class Form1
 
     End Sub
     'выборка имён папок
-    Private Function name_folder(ByVal path As String)
+    Private Function file_name(ByVal path As String)
         ' Returns the text after the last backslash, so "C:\a\b.txt" gives "b.txt".
-        Dim BBi As String = path.Remove(0, path.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
-        Return BBi
+        Return path.Remove(0, path.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
     End Function
     'сравнение файлов (пока не используется)
     Private Function FileCompare(ByVal file1 As String, ByVal file2 As String) As Boolean
@@ -360,11 +355,11 @@ Public Class Form1
     End Function
     'событие перед закрытием программы
     Private Sub Form1_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        If startid_chicl = True Then
-            ' Yes lets the form close and sets x_stop, so the running scan returns at its next
+        If scan_running = True Then
+            ' Yes lets the form close and sets stop_scan, so the running scan returns at its next
             ' check.
             If MsgBox(language_files(14), MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                x_stop = True
+                stop_scan = True
             Else
                 e.Cancel = True
 
@@ -372,14 +367,14 @@ Public Class Form1
         End If
 
     End Sub
-    Dim folder As String
+    Dim language_folder As String
     'событие на загрузку формы 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Try
-            folder = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik", "language", "en-EN"), "en-EN")
+            language_folder = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik", "language", "en-EN"), "en-EN")
             'загружаем настройки языка
-            language_files = IO.File.ReadAllLines(Application.StartupPath & "\language\" & folder & "\msfdf.lng")
+            language_files = IO.File.ReadAllLines(Application.StartupPath & "\language\" & language_folder & "\msfdf.lng")
 
             ListView1.Columns.Add(language_files(15), -2, HorizontalAlignment.Left)
             ListView1.Columns.Add(language_files(16), -2, HorizontalAlignment.Left)
@@ -391,17 +386,17 @@ Public Class Form1
             'загружаем сохранённый фильтр
             filters = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik Search for duplicate files", "Filter", "*.*"), "*.*").ToString.Split(";")
             ' загружаем сохранённую переменную округления до ...
-            r_ound = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik Search for duplicate files", "Round", 2), 2)
+            round_digits = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik Search for duplicate files", "Round", 2), 2)
             ' загружаем сохранённую переменную Кб, Мб, Гб ...
-            kb_mb_gb = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik Search for duplicate files", "Size", 1024), 1024)
+            size_divisor = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik Search for duplicate files", "Size", 1024), 1024)
             ' Any other saved divisor leaves the unit text set in the constructor.
-            Select Case kb_mb_gb
+            Select Case size_divisor
                 Case 1
-                    rasmer_kb_mb_gb = " " & language_files(20)
+                    size_unit = " " & language_files(20)
                 Case 1024
-                    rasmer_kb_mb_gb = " " & language_files(21)
+                    size_unit = " " & language_files(21)
                 Case 1024 * 1024
-                    rasmer_kb_mb_gb = " " & language_files(22)
+                    size_unit = " " & language_files(22)
             End Select
             ' Only the value 1 turns a flag on. These flags default to 0, which replaces the True
             ' defaults set in the constructor.
@@ -439,9 +434,9 @@ Public Class Form1
             End With
 
 
-            ListView1.ContextMenuStrip = contex
-            AddHandler contex.Opening, AddressOf open_context
-            contex.RenderMode = ToolStripRenderMode.System
+            ListView1.ContextMenuStrip = context_menu
+            AddHandler context_menu.Opening, AddressOf open_context
+            context_menu.RenderMode = ToolStripRenderMode.System
             If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik Search for duplicate files", "Show error md5", 0) = 1 Then
                 show_errors_md5 = True
             End If
@@ -456,34 +451,33 @@ Public Class Form1
     Private Sub open_context()
         ' The menu is rebuilt on each opening. Clearing it first keeps items and their handlers
         ' from stacking up.
-        contex.Items.Clear()
-        Dim BasketItem As ToolStripMenuItem
+        context_menu.Items.Clear()
+        Dim explorer_item As ToolStripMenuItem
         Dim item As ListView.SelectedIndexCollection = ListView1.SelectedIndices
-        BasketItem = New ToolStripMenuItem
-        BasketItem.Text = language_files(29)
-        If item.Count > 1 Then BasketItem.Text = language_files(29) & "(" & item.Count & ")"
-        AddHandler BasketItem.Click, AddressOf click_context
-        contex.Items.Add(BasketItem)
+        explorer_item = New ToolStripMenuItem
+        explorer_item.Text = language_files(29)
+        If item.Count > 1 Then explorer_item.Text = language_files(29) & "(" & item.Count & ")"
+        AddHandler explorer_item.Click, AddressOf click_context
+        context_menu.Items.Add(explorer_item)
     End Sub
     'контекстное меню
     Private Sub click_context()
         Try
             Dim select_item As ListView.SelectedIndexCollection = ListView1.SelectedIndices
-            For Each strb In select_item
-                Dim str% = strb
+            For Each index As Integer In select_item
                 ' explorer.exe with /select, opens one window per selected row with that file
                 ' highlighted. The quotes keep paths with spaces intact.
-                Process.Start("explorer.exe", "/select,""" & ListView1.Items(str).SubItems(1).Text & """")
+                Process.Start("explorer.exe", "/select,""" & ListView1.Items(index).SubItems(1).Text & """")
             Next
         Catch ex As Exception
             MsgBox(ex.Message & vbNewLine & "Error start explorer 0x2", MsgBoxStyle.Critical)
         End Try
     End Sub
     'проверка на сумму переведённых файлов в MD5
-    Private Function MD5_SuM(ByVal file1 As String, ByVal file2 As String) As Boolean
+    Private Function files_md5_equal(ByVal file1 As String, ByVal file2 As String) As Boolean
 
         Try
-            ' Same hex format as MD5_SuM2; any error yields False.
+            ' Same hex format as file_md5; any error yields False.
             Dim S1 = System.BitConverter.ToString(Security.Cryptography.MD5.Create.ComputeHash(IO.File.OpenRead(file1))).Replace("-", "").ToLower
             Application.DoEvents()
             Dim S2 = System.BitConverter.ToString(Security.Cryptography.MD5.Create.ComputeHash(IO.File.OpenRead(file2))).Replace("-", "").ToLower
@@ -497,14 +491,14 @@ Public Class Form1
         Return False
     End Function
     'проверка MD5
-    Private Function MD5_boolean(ByVal file1 As String, ByVal file2 As String) As Boolean
+    Private Function md5_match(ByVal file1 As String, ByVal file2 As String) As Boolean
         If file1 = file2 AndAlso file1 <> "NoN" Then
             Return True
         End If
         Return False
     End Function
     'чтение MD5 + создание базы
-    Private Function MD5_SuM2(ByVal file1 As String)
+    Private Function file_md5(ByVal file1 As String)
 
         Try
             Using stream As IO.FileStream = IO.File.OpenRead(file1)
@@ -522,10 +516,10 @@ Public Class Form1
     End Function
     'остановка сканирования
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
-        ' Only raises the flag; the scan stops at its next x_stop check.
-        x_stop = True
+        ' Only raises the flag; the scan stops at its next stop_scan check.
+        stop_scan = True
         Button5.Enabled = True
-        startid_chicl = False
+        scan_running = False
         Label1.Text = language_files(30)
         If ListView1.Items.Count < 0 Then
             Button4.Enabled = True
@@ -569,13 +563,13 @@ Public Class Form1
 
             End If
         Next
-        Dim C As UInt16
+        Dim removed As UInt16
         For I As Integer = 0 To ListView1.Items.Count - 1
-            ' C counts rows already removed and shifts the index back to match. With checked rows
+            ' removed counts the rows taken out and shifts the index back to match. With checked rows
             ' at 1 and 2, both are removed at index 1, the second as 2 - 1.
-            If ListView1.Items(I - C).Checked = True Then
-                ListView1.Items.RemoveAt(ListView1.Items(I - C).Index)
-                C += 1
+            If ListView1.Items(I - removed).Checked = True Then
+                ListView1.Items.RemoveAt(ListView1.Items(I - removed).Index)
+                removed += 1
                 Application.DoEvents()
             End If
 
@@ -588,22 +582,22 @@ Public Class Form1
     Private Sub ListView1_ItemChecked(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckedEventArgs) Handles ListView1.ItemChecked
         Try
             Label7.Text = language_files(32) & " " & ListView1.CheckedItems.Count
-            Dim R As Decimal
+            Dim checked_size As Decimal
             For I As Integer = 0 To ListView1.Items.Count - 1
                 If ListView1.Items(I).Checked = True Then
-                    R += ListView1.Items(I).SubItems(3).Text.Remove(ListView1.Items(I).SubItems(3).Text.LastIndexOf(" ") - 1, ListView1.Items(I).SubItems(3).Text.Length - ListView1.Items(I).SubItems(3).Text.LastIndexOf(" ") + 1)
+                    checked_size += ListView1.Items(I).SubItems(3).Text.Remove(ListView1.Items(I).SubItems(3).Text.LastIndexOf(" ") - 1, ListView1.Items(I).SubItems(3).Text.Length - ListView1.Items(I).SubItems(3).Text.LastIndexOf(" ") + 1)
                 End If
                 Application.DoEvents()
             Next
-            Select Case kb_mb_gb
+            Select Case size_divisor
                 Case 1024
-                    Label8.Text = language_files(33) & " " & R & " " & language_files(21)
+                    Label8.Text = language_files(33) & " " & checked_size & " " & language_files(21)
                 Case 1024 * 1024
-                    Label8.Text = language_files(33) & " " & R & " " & language_files(22)
+                    Label8.Text = language_files(33) & " " & checked_size & " " & language_files(22)
                 Case 1
-                    Label8.Text = language_files(33) & " " & R & " " & language_files(20)
+                    Label8.Text = language_files(33) & " " & checked_size & " " & language_files(20)
                 Case Else
-                    Label8.Text = language_files(33) & " " & R & rasmer_kb_mb_gb
+                    Label8.Text = language_files(33) & " " & checked_size & size_unit
             End Select
 
         Catch ex As Exception
@@ -615,7 +609,7 @@ Public Class Form1
     End Sub
 
     'выборка листа folder
-    Private Function path_f(ByVal path As String)
+    Private Function parent_folder(ByVal path As String)
         ' "C:\a\b.txt" gives "C:\a". A path with no backslash makes Remove throw.
         path = path.Remove(path.LastIndexOf("\"), path.Length - path.LastIndexOf("\"))
         Return path

@@ -83,9 +83,9 @@ Public Class Form2
         Registry.SetValue(key, "Show error md5", If(CheckBox4.Checked, 1, 0), RegistryValueKind.DWord)
 
         Form1.filters = TextBox1.Text.Split(";")
-        Form1.r_ound = NumericUpDown1.Value
-        Form1.kb_mb_gb = size
-        Form1.rasmer_kb_mb_gb = " " & Form1.language_files(20 + ComboBox1.SelectedIndex)
+        Form1.round_digits = NumericUpDown1.Value
+        Form1.size_divisor = size
+        Form1.size_unit = " " & Form1.language_files(20 + ComboBox1.SelectedIndex)
         Form1.only_the_same_name = CheckBox1.Checked
         Form1.only_the_same_format = CheckBox2.Checked
         Form1.file_size = NumericUpDown2.Value
