@@ -46,12 +46,12 @@ Public Class CleanerTests
 
     Private Sub SearchRegistry()
         RaiseMouse(Member(Of PictureBox)("registry_control"), "OnMouseClick", MouseButtons.Left)
-        ClickOn(Member(Of belrevik_button)("butt").Label1)
+        ClickOn(Member(Of belrevik_button)("registry_search_button").Label1)
     End Sub
 
     Private Sub SearchFiles()
         RaiseMouse(Member(Of PictureBox)("clear_control"), "OnMouseClick", MouseButtons.Left)
-        ClickOn(Member(Of belrevik_button)("button_clean_find").Label1)
+        ClickOn(Member(Of belrevik_button)("file_search_button").Label1)
     End Sub
 
     Private Function Plant(ByVal name As String) As String
@@ -73,8 +73,8 @@ Public Class CleanerTests
         Assert.Equal(FormBorderStyle.None, f.FormBorderStyle)
         Assert.True(Member(Of PictureBox)("registry_control").Visible)
         Assert.True(Member(Of PictureBox)("clear_control").Visible)
-        Dim panel As Panel = Member(Of Panel)("panel_s")
-        Dim arrow As PictureBox = Member(Of PictureBox)("controll_sver_ra")
+        Dim panel As Panel = Member(Of Panel)("side_panel")
+        Dim arrow As PictureBox = Member(Of PictureBox)("expand_arrow")
         ClickOn(arrow)
         Assert.Equal(200, panel.Width)
         ClickOn(arrow)
@@ -115,7 +115,7 @@ Public Class CleanerTests
         Dim startup As belrevik_checkbox = Member(Of Panel)("panel_reg_control").Controls.OfType(Of belrevik_checkbox).Single(Function(c) c.i = 0)
         ClickOn(startup.Label1)
         Assert.Equal({1, 0, 0, 0}, CType(Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik Cleaner", "list_reg", Nothing), Byte()).Select(Function(b) CInt(b)).ToArray())
-        ClickOn(Member(Of belrevik_button)("butt").Label1)
+        ClickOn(Member(Of belrevik_button)("registry_search_button").Label1)
         Assert.Single(Rows())
     End Sub
 
@@ -128,7 +128,7 @@ Public Class CleanerTests
         Start()
         SearchRegistry()
         Rows().Single(Function(r) r.SubItems(2).Text = "kept").Checked = False
-        ClickOn(Member(Of belrevik_button)("butt2").Label1)
+        ClickOn(Member(Of belrevik_button)("registry_clean_button").Label1)
         Dim run As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run")
         Assert.Equal({"kept"}, run.GetValueNames())
         Assert.Equal(Date.Today.ToString("dd.MM.yyyy"), Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik System Care", "Belrevik Cleaner", ""))
@@ -161,7 +161,7 @@ Public Class CleanerTests
         Start()
         SearchRegistry()
         Assert.Equal({app & "|", run_key & "|gone", machine_app & "|"}, Rows().Select(Function(r) r.SubItems(1).Text & "|" & r.SubItems(2).Text).OrderBy(Function(t) t).ToArray())
-        ClickOn(Member(Of belrevik_button)("butt2").Label1)
+        ClickOn(Member(Of belrevik_button)("registry_clean_button").Label1)
         Assert.Null(Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\App Paths\gone.exe"))
         Assert.Empty(Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run").GetValueNames())
         Assert.Equal("100%", FieldOf(Of Label)(Member(Of progress_bar)("progress_bar_belrevik"), "lbl").Text)
@@ -224,7 +224,7 @@ Public Class CleanerTests
             RaiseEvent_(view, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 1, 1, 0))
             Assert.Equal(CStr(view.Items(0).Tag), boxes.Texts.Single())
         End Using
-        ClickOn(Member(Of belrevik_button)("button_clean_file").Label1)
+        ClickOn(Member(Of belrevik_button)("file_clean_button").Label1)
         Assert.False(File.Exists(listed))
         Assert.False(File.Exists(deeper))
         Assert.True(File.Exists(excepted))
@@ -306,13 +306,13 @@ Public Class CleanerTests
         Registry.SetValue(key & "\sub", "big", 1L, RegistryValueKind.QWord)
         Start()
         Using view As New ListView
-            Assert.Equal(6, CInt(f.all_Keys(Registry.CurrentUser, "Software\belrevik\export", view, True)))
+            Assert.Equal(6, CInt(f.count_values(Registry.CurrentUser, "Software\belrevik\export", view, True)))
             Assert.Empty(view.Items)
-            f.allKeys(Registry.CurrentUser, "Software\belrevik\export", view, False)
+            f.list_values(Registry.CurrentUser, "Software\belrevik\export", view, False)
             Assert.Equal({"bytes", "path"}, view.Items.Cast(Of ListViewItem).Select(Function(r) r.Text).OrderBy(Function(t) t).ToArray())
             Dim desktop As String = Environment.GetFolderPath(Environment.SpecialFolder.Desktop)
             Directory.CreateDirectory(desktop)
-            f.allKeys_(Registry.CurrentUser, "Software\belrevik\export", view, True)
+            f.export_values(Registry.CurrentUser, "Software\belrevik\export", view, True)
             Dim reg As String() = File.ReadAllLines(Path.Combine(desktop, "m.reg"))
             Assert.Contains("""count""=dword:0000000a", reg)
             Assert.Contains("""expand""=hex(2):25,00,78,00,25,00,00,00", reg)
@@ -325,12 +325,12 @@ Public Class CleanerTests
     <Fact>
     Public Sub Share_icons_light_up_under_the_mouse()
         Start()
-        Dim vk As PictureBox = Member(Of PictureBox)("grops_v")
+        Dim vk As PictureBox = Member(Of PictureBox)("vk_icon")
         Assert.Same(Member(Of Bitmap)("vk_1"), vk.Image)
         RaiseMouse(vk, "OnMouseMove", MouseButtons.None)
         Assert.Same(Member(Of Bitmap)("vk_2"), vk.Image)
         RaiseEvent_(vk, "OnMouseLeave", EventArgs.Empty)
         Assert.Same(Member(Of Bitmap)("vk_1"), vk.Image)
-        Assert.Equal(f.lang(4), Member(Of Panel)("pan_Share").Controls.OfType(Of Label).Single().Text)
+        Assert.Equal(f.lang(4), Member(Of Panel)("share_panel").Controls.OfType(Of Label).Single().Text)
     End Sub
 End Class

@@ -6,34 +6,34 @@ Partial Class Form1
         InitializeComponent()
         registry_control = New PictureBox
         clear_control = New PictureBox
-        panel_s = New Panel
-        controll_sver_ra = New PictureBox
+        side_panel = New Panel
+        expand_arrow = New PictureBox
         progress_bar_belrevik = New progress_bar
-        contex = New ContextMenuStrip
-        contex2 = New ContextMenuStrip
+        file_menu = New ContextMenuStrip
+        registry_menu = New ContextMenuStrip
         panel_file_clean = New Panel
         belrevik_sett = New belrevik_setting
-        pan_Share = New Panel
+        share_panel = New Panel
         vk_1 = New Bitmap(Application.StartupPath & "/images/vk.png")
         vk_2 = New Bitmap(Application.StartupPath & "/images/vk_move.png")
         G_plus_1 = New Bitmap(Application.StartupPath & "/images/Google plus.png")
         G_plus_2 = New Bitmap(Application.StartupPath & "/images/Google plus_move.png")
         facebook_1 = New Bitmap(Application.StartupPath & "/images/facebook.png")
         facebook_2 = New Bitmap(Application.StartupPath & "/images/facebook_move.png")
-        grops_v = New PictureBox
-        grops_g = New PictureBox
-        grops_f = New PictureBox
-        butt = New belrevik_button
-        butt2 = New belrevik_button
+        vk_icon = New PictureBox
+        g_plus_icon = New PictureBox
+        facebook_icon = New PictureBox
+        registry_search_button = New belrevik_button
+        registry_clean_button = New belrevik_button
         button_up = New Belrevik_up
         panel_reg_control = New Panel
         ListView_1 = New ListView
-        button_clean_file = New belrevik_button
-        button_clean_find = New belrevik_button
+        file_clean_button = New belrevik_button
+        file_search_button = New belrevik_button
         back_image = New Bitmap(Application.StartupPath & "/images/red.png")
         belrevik_reg_file = "Belrevik Registry Editor Version 1.00"
         ' One check box a category ("$" line) of the registry base and one flag a row of the files base.
-        che_box_mass = New Boolean(IO.File.ReadAllLines(Application.StartupPath & "\belrevik registry base.mfrb").Count(Function(l) l.StartsWith("$")) - 1) {}
+        category_checked = New Boolean(IO.File.ReadAllLines(Application.StartupPath & "\belrevik registry base.mfrb").Count(Function(l) l.StartsWith("$")) - 1) {}
         program_list_boolean = New Boolean(IO.File.ReadAllLines(Application.StartupPath & "\belrevik files base.mrf").Length - 1) {}
         AddHandler Load, AddressOf Form1_Load
         AddHandler MouseDown, AddressOf Form1_MouseDown

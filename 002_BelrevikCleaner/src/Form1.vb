@@ -8,39 +8,39 @@ Partial Public Class Form1
 
     Dim registry_control As PictureBox
     Dim clear_control As PictureBox
-    Dim panel_s As Panel
-    Dim controll_sver_ra As PictureBox
+    Dim side_panel As Panel
+    Dim expand_arrow As PictureBox
     Dim keys_exception As String()
 
     Dim progress_bar_belrevik As progress_bar
-    Dim contex As ContextMenuStrip
-    Dim contex2 As ContextMenuStrip
+    Dim file_menu As ContextMenuStrip
+    Dim registry_menu As ContextMenuStrip
     Dim panel_file_clean As Panel
     Dim belrevik_sett As belrevik_setting
     Dim file_registry_lng As String()
     Dim program_list As Object()
     Public lang As Object()
-    Dim folder As String
+    Dim language_folder As String
     Private NoSave As Boolean
     Public max_day_life As UShort
-    Private pan_Share As Panel
+    Private share_panel As Panel
     Private vk_1 As Bitmap
     Private vk_2 As Bitmap
     Private G_plus_1 As Bitmap
     Private G_plus_2 As Bitmap
     Private facebook_1 As Bitmap
     Private facebook_2 As Bitmap
-    Private grops_v As PictureBox
-    Private grops_g As PictureBox
-    Private grops_f As PictureBox
-    Dim link_st As String
-    Private butt As belrevik_button
-    Private butt2 As belrevik_button
+    Private vk_icon As PictureBox
+    Private g_plus_icon As PictureBox
+    Private facebook_icon As PictureBox
+    Dim link As String
+    Private registry_search_button As belrevik_button
+    Private registry_clean_button As belrevik_button
     Private button_up As Belrevik_up
     Private panel_reg_control As Panel
     Private ListView_1 As ListView
-    Private button_clean_file As belrevik_button
-    Private button_clean_find As belrevik_button
+    Private file_clean_button As belrevik_button
+    Private file_search_button As belrevik_button
     Dim File_exception As String()
 
     Friend WithEvents Label1 As System.Windows.Forms.Label
@@ -50,12 +50,12 @@ Partial Public Class Form1
     Private Sub Form1_Load(sender As Object, e As EventArgs)
 
         Try
-            Dim data As String
+            Dim backup_file As String
             ' The language folder name comes from the registry and defaults to "en-EN". Every .lng
             ' file below is read from that folder, so if one is missing, Load fails with the 0x1
             ' message.
-            folder = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik", "language", "en-EN"), "en-EN")
-            lang = IO.File.ReadAllLines(Application.StartupPath & "\language\" & folder & "\Belrevik cleaner.lng",
+            language_folder = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik", "language", "en-EN"), "en-EN")
+            lang = IO.File.ReadAllLines(Application.StartupPath & "\language\" & language_folder & "\Belrevik cleaner.lng",
                                     Encoding.UTF8)
             Text = "Belrevik Cleaner"
             ' Any command-line arguments are treated as one file path. The file is opened and the
@@ -66,13 +66,13 @@ Partial Public Class Form1
                 ' spaces come back as one space.
                 For i As Integer = 0 To My.Application.CommandLineArgs.Count - 1
                     If i = My.Application.CommandLineArgs.Count - 1 Then
-                        data += My.Application.CommandLineArgs.Item(i)
+                        backup_file += My.Application.CommandLineArgs.Item(i)
                     Else
-                        data += My.Application.CommandLineArgs.Item(i) & " "
+                        backup_file += My.Application.CommandLineArgs.Item(i) & " "
                     End If
                 Next
-                If IO.File.Exists(data) Then
-                    belrevik_reg_file_open(data, 0)
+                If IO.File.Exists(backup_file) Then
+                    belrevik_reg_file_open(backup_file, 0)
                 Else
                     MsgBox("file error")
                 End If
@@ -91,14 +91,14 @@ Partial Public Class Form1
                 Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) &
                                           "\Belrevik\Registry backup")
             End If
-            Dim val = Directory.GetFiles(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) &
+            Dim backups = Directory.GetFiles(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) &
                                          "\Belrevik\Registry backup")
-            For i As Integer = 0 To val.Count - 1
-                If minimum_time(New FileInfo(val(i)).CreationTime, max_day_life) = True Then
+            For i As Integer = 0 To backups.Count - 1
+                If minimum_time(New FileInfo(backups(i)).CreationTime, max_day_life) = True Then
                     ' Delete failures are ignored so that one locked backup does not stop the
                     ' sweep over the rest.
                     Try
-                        File.Delete(val(i))
+                        File.Delete(backups(i))
                     Catch ex As Exception
 
                     End Try
@@ -106,10 +106,10 @@ Partial Public Class Form1
                 End If
             Next
             file_registry_lng = IO.File.ReadAllLines(
-                Application.StartupPath & "\language\" & folder & "\Registry list.lng",
+                Application.StartupPath & "\language\" & language_folder & "\Registry list.lng",
                 Encoding.UTF8)
             program_list = IO.File.ReadAllLines(
-                Application.StartupPath & "\language\" & folder & "\Program list.lng",
+                Application.StartupPath & "\language\" & language_folder & "\Program list.lng",
                 Encoding.UTF8)
             If File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) &
                            "\Belrevik\Exception file\file.mfebase") Then
@@ -149,7 +149,7 @@ Partial Public Class Form1
                             "\Belrevik\Exception file")
                     End If
                 End If
-                ' "±" separates a key path from a value name, the same format add_to_ex_reg
+                ' "±" separates a key path from a value name, the same format add_key_to_exceptions
                 ' appends. A line without "±" names the whole key.
                 IO.File.WriteAllLines(
                     Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) &
@@ -166,9 +166,9 @@ Partial Public Class Form1
                         "\Belrevik\Exception file\Keys exception.mfebase")
             End If
             registry_control.Image = New Bitmap(Application.StartupPath & "/images/registry.png")
-            AddHandler registry_control.MouseMove, AddressOf sregistry_control
-            AddHandler registry_control.MouseLeave, AddressOf sregistry_control2
-            AddHandler registry_control.MouseClick, AddressOf clean_registry
+            AddHandler registry_control.MouseMove, AddressOf registry_control_MouseMove
+            AddHandler registry_control.MouseLeave, AddressOf registry_control_MouseLeave
+            AddHandler registry_control.MouseClick, AddressOf show_registry_cleaner
             registry_control.BackColor = Color.Transparent
             registry_control.Location = New Point(350, 200)
             registry_control.Size = New Size(70, 70)
@@ -176,9 +176,9 @@ Partial Public Class Form1
             registry_control.SizeMode = PictureBoxSizeMode.StretchImage
             Controls.Add(registry_control)
             clear_control.Image = New Bitmap(Application.StartupPath & "/images/clear.png")
-            AddHandler clear_control.MouseMove, AddressOf clea_control
-            AddHandler clear_control.MouseLeave, AddressOf clea_control2
-            AddHandler clear_control.MouseClick, AddressOf clea_control_click
+            AddHandler clear_control.MouseMove, AddressOf clear_control_MouseMove
+            AddHandler clear_control.MouseLeave, AddressOf clear_control_MouseLeave
+            AddHandler clear_control.MouseClick, AddressOf show_file_cleaner
             clear_control.BackColor = Color.Transparent
             clear_control.Location = New Point(250, 200)
             clear_control.Size = New Size(70, 70)
@@ -212,74 +212,74 @@ Partial Public Class Form1
             Close()
         End Try
         Try
-            panel_s.Location = New Point(Width - panel_s.Width - 5, 30)
-            panel_s.BackColor = Color.FromArgb(255, 255, 255)
-            panel_s.Height = Height - 100
-            panel_s.AutoScroll = True
-            Controls.Add(panel_s)
+            side_panel.Location = New Point(Width - side_panel.Width - 5, 30)
+            side_panel.BackColor = Color.FromArgb(255, 255, 255)
+            side_panel.Height = Height - 100
+            side_panel.AutoScroll = True
+            Controls.Add(side_panel)
 
-            controll_sver_ra.Image = New Bitmap(Application.StartupPath & "/images/turn.png")
+            expand_arrow.Image = New Bitmap(Application.StartupPath & "/images/turn.png")
             ' AutoSize must be set before Width and Height are read below, because they come from
             ' the image size.
-            controll_sver_ra.SizeMode = PictureBoxSizeMode.AutoSize
-            controll_sver_ra.BackColor = Color.Transparent
-            ' This depends on panel_s already being positioned, since the arrow sits flush against
+            expand_arrow.SizeMode = PictureBoxSizeMode.AutoSize
+            expand_arrow.BackColor = Color.Transparent
+            ' This depends on side_panel already being positioned, since the arrow sits flush against
             ' its left edge.
-            controll_sver_ra.Left = panel_s.Left - controll_sver_ra.Width
+            expand_arrow.Left = side_panel.Left - expand_arrow.Width
             ' Integer division by "/" yields a Double, which is rounded on assignment. For
             ' example, Height 500 and an image 41 px high give 250 - 20.5 = 229.5, stored as 230.
-            controll_sver_ra.Top = Height / 2 - controll_sver_ra.Height / 2
-            AddHandler controll_sver_ra.Click, AddressOf expand
-            Controls.Add(controll_sver_ra)
+            expand_arrow.Top = Height / 2 - expand_arrow.Height / 2
+            AddHandler expand_arrow.Click, AddressOf expand
+            Controls.Add(expand_arrow)
 
             progress_bar_belrevik.Size = New Size(Width / 2, 15)
             progress_bar_belrevik.Location = New Point(90, Width / 2 - 15)
             progress_bar_belrevik.Hide()
             Controls.Add(progress_bar_belrevik)
-            Controls.Add(button_clean_find)
-            Controls.Add(button_clean_file)
-            button_clean_find.Hide()
-            button_clean_file.Hide()
-            ' The buttons sit 30 px below panel_s. With Height 500, panel_s spans 30 to 430, so
+            Controls.Add(file_search_button)
+            Controls.Add(file_clean_button)
+            file_search_button.Hide()
+            file_clean_button.Hide()
+            ' The buttons sit 30 px below side_panel. With Height 500, side_panel spans 30 to 430, so
             ' the buttons span 460 to 490.
-            button_clean_find.Location = New Point(panel_s.Left, panel_s.Top + panel_s.Height + 10 + 20)
+            file_search_button.Location = New Point(side_panel.Left, side_panel.Top + side_panel.Height + 10 + 20)
             ' lang(0) to lang(4) are lines of Belrevik cleaner.lng. A file with fewer than five lines
             ' throws here or in load_panel_Share.
-            button_clean_find.Label1.Text = lang(0)
-            button_clean_find.Height = 30
-            button_clean_find.Width = 90
+            file_search_button.Label1.Text = lang(0)
+            file_search_button.Height = 30
+            file_search_button.Width = 90
             ' The handler is attached to the inner Label1, so only clicks on that label start the
             ' action.
-            AddHandler button_clean_find.Label1.Click, AddressOf button_clean_ok
-            button_clean_file.Location = New Point(panel_s.Left + button_clean_find.Width + 10,
-                                                   panel_s.Top + panel_s.Height + 10 + 20)
-            button_clean_file.Label1.Text = lang(1)
-            button_clean_file.Height = 30
-            button_clean_file.Width = 90
-            AddHandler button_clean_file.Label1.Click, AddressOf clean_file
-            Dim open_reg As New ToolStripMenuItem
-            open_reg.Text = lang(2)
-            contex.Items.Add(open_reg)
+            AddHandler file_search_button.Label1.Click, AddressOf find_files
+            file_clean_button.Location = New Point(side_panel.Left + file_search_button.Width + 10,
+                                                   side_panel.Top + side_panel.Height + 10 + 20)
+            file_clean_button.Label1.Text = lang(1)
+            file_clean_button.Height = 30
+            file_clean_button.Width = 90
+            AddHandler file_clean_button.Label1.Click, AddressOf clean_files
+            Dim open_file_item As New ToolStripMenuItem
+            open_file_item.Text = lang(2)
+            file_menu.Items.Add(open_file_item)
 
-            Dim up As New ToolStripMenuItem
-            up.Text = lang(3)
-            contex.Items.Add(up)
+            Dim file_exception_item As New ToolStripMenuItem
+            file_exception_item.Text = lang(3)
+            file_menu.Items.Add(file_exception_item)
 
-            AddHandler open_reg.Click, AddressOf open_folder
-            AddHandler up.Click, AddressOf add_to_ex
+            AddHandler open_file_item.Click, AddressOf open_folder
+            AddHandler file_exception_item.Click, AddressOf add_file_to_exceptions
 
             ' Each menu gets its own items because a ToolStripMenuItem can belong to only one
             ' ToolStrip at a time.
-            Dim open_reg2 As New ToolStripMenuItem
-            open_reg2.Text = lang(2)
-            contex2.Items.Add(open_reg2)
+            Dim open_key_item As New ToolStripMenuItem
+            open_key_item.Text = lang(2)
+            registry_menu.Items.Add(open_key_item)
 
-            Dim up2 As New ToolStripMenuItem
-            up2.Text = lang(3)
-            contex2.Items.Add(up2)
+            Dim key_exception_item As New ToolStripMenuItem
+            key_exception_item.Text = lang(3)
+            registry_menu.Items.Add(key_exception_item)
 
-            AddHandler open_reg2.Click, AddressOf open_regedit
-            AddHandler up2.Click, AddressOf add_to_ex_reg
+            AddHandler open_key_item.Click, AddressOf open_regedit
+            AddHandler key_exception_item.Click, AddressOf add_key_to_exceptions
             ListView_1.Location = New Point(90, 90)
             ListView_1.Width = Width / 2
             ListView_1.Height = Width / 3
@@ -339,7 +339,7 @@ Partial Public Class Form1
         Next
     End Sub
 
-    Private Sub add_to_ex_reg()
+    Private Sub add_key_to_exceptions()
         For Each i As Integer In ListView_1.SelectedIndices
             ' The StreamWriter opens in append mode, and each selected row adds one line in UTF-8.
             Dim sr As New IO.StreamWriter(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) &
@@ -388,7 +388,7 @@ Partial Public Class Form1
 
 
     Private Sub load_panel_Share()
-        pan_Share.Dock = DockStyle.Fill
+        share_panel.Dock = DockStyle.Fill
 
 
         If My.Computer.Network.IsAvailable Then
@@ -399,78 +399,78 @@ Partial Public Class Form1
                 Dim news As WebBrowser = New WebBrowser
                 news.Navigate("http://software-news.example/News.html")
                 news.Location = New Point(10, 10)
-                ' The news view takes half of panel_s's height, leaving the lower part for the
+                ' The news view takes half of side_panel's height, leaving the lower part for the
                 ' share icons.
-                news.Size = New Size(pan_Share.Width - 20, panel_s.Height / 2)
+                news.Size = New Size(share_panel.Width - 20, side_panel.Height / 2)
                 news.WebBrowserShortcutsEnabled = False
-                pan_Share.Controls.Add(news)
+                share_panel.Controls.Add(news)
             End If
         End If
 
         memory_ram_clean()
 
-        ' The icons are 50 px square, 10 px apart and 10 px above the bottom of panel_s. With a
+        ' The icons are 50 px square, 10 px apart and 10 px above the bottom of side_panel. With a
         ' panel 400 px high, their top is at 340.
-        grops_v.Location = New Point(15, panel_s.Height - 10 - 50)
-        grops_v.Image = vk_1
-        grops_v.Size = New Size(50, 50)
-        grops_v.Cursor = System.Windows.Forms.Cursors.Hand
-        grops_v.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
-        AddHandler grops_v.MouseMove, AddressOf v_move
-        AddHandler grops_v.MouseLeave, AddressOf v_normal
-        AddHandler grops_v.MouseClick, AddressOf v_click
-        pan_Share.Controls.Add(grops_v)
+        vk_icon.Location = New Point(15, side_panel.Height - 10 - 50)
+        vk_icon.Image = vk_1
+        vk_icon.Size = New Size(50, 50)
+        vk_icon.Cursor = System.Windows.Forms.Cursors.Hand
+        vk_icon.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
+        AddHandler vk_icon.MouseMove, AddressOf v_move
+        AddHandler vk_icon.MouseLeave, AddressOf v_normal
+        AddHandler vk_icon.MouseClick, AddressOf v_click
+        share_panel.Controls.Add(vk_icon)
 
-        grops_g.Location = New Point(grops_v.Width + grops_v.Left + 10, panel_s.Height - 10 - 50)
-        grops_g.Image = G_plus_1
-        grops_g.Size = New Size(50, 50)
-        grops_g.Cursor = System.Windows.Forms.Cursors.Hand
-        grops_g.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
-        AddHandler grops_g.MouseMove, AddressOf g_move
-        AddHandler grops_g.MouseLeave, AddressOf g_normal
-        AddHandler grops_g.MouseClick, AddressOf g_click
-        pan_Share.Controls.Add(grops_g)
+        g_plus_icon.Location = New Point(vk_icon.Width + vk_icon.Left + 10, side_panel.Height - 10 - 50)
+        g_plus_icon.Image = G_plus_1
+        g_plus_icon.Size = New Size(50, 50)
+        g_plus_icon.Cursor = System.Windows.Forms.Cursors.Hand
+        g_plus_icon.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
+        AddHandler g_plus_icon.MouseMove, AddressOf g_move
+        AddHandler g_plus_icon.MouseLeave, AddressOf g_normal
+        AddHandler g_plus_icon.MouseClick, AddressOf g_click
+        share_panel.Controls.Add(g_plus_icon)
 
-        grops_f.Location = New Point(grops_g.Width + grops_g.Left + 10, panel_s.Height - 10 - 50)
-        grops_f.Image = facebook_1
-        grops_f.Cursor = System.Windows.Forms.Cursors.Hand
-        grops_f.Size = New Size(50, 50)
-        grops_f.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
+        facebook_icon.Location = New Point(g_plus_icon.Width + g_plus_icon.Left + 10, side_panel.Height - 10 - 50)
+        facebook_icon.Image = facebook_1
+        facebook_icon.Cursor = System.Windows.Forms.Cursors.Hand
+        facebook_icon.Size = New Size(50, 50)
+        facebook_icon.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
 
-        AddHandler grops_f.MouseMove, AddressOf f_move
-        AddHandler grops_f.MouseLeave, AddressOf f_normal
-        AddHandler grops_f.MouseClick, AddressOf f_click
-        pan_Share.Controls.Add(grops_f)
+        AddHandler facebook_icon.MouseMove, AddressOf f_move
+        AddHandler facebook_icon.MouseLeave, AddressOf f_normal
+        AddHandler facebook_icon.MouseClick, AddressOf f_click
+        share_panel.Controls.Add(facebook_icon)
 
         Dim share As Label = New Label
         share.Text = lang(4)
         share.Font = New Font(share.Font.FontFamily, 20, FontStyle.Italic, GraphicsUnit.Pixel)
         share.AutoSize = True
         ' Centering reads share.Width, so Text, Font and AutoSize are set first.
-        share.Left = pan_Share.Width / 2 - share.Width / 2
+        share.Left = share_panel.Width / 2 - share.Width / 2
 
         ' The caption sits 30 px above the icon row.
-        share.Top = grops_f.Top - 30
-        pan_Share.Controls.Add(share)
-        panel_s.Controls.Add(pan_Share)
+        share.Top = facebook_icon.Top - 30
+        share_panel.Controls.Add(share)
+        side_panel.Controls.Add(share_panel)
     End Sub
 
-    Private Sub st()
+    Private Sub open_link()
         Try
             ' Errors are ignored so that an empty or unopenable link does nothing instead of
             ' raising an error.
-            Process.Start(link_st)
+            Process.Start(link)
         Catch ex As Exception
 
         End Try
     End Sub
 
     Private Sub v_move()
-        grops_v.Image = vk_2
+        vk_icon.Image = vk_2
     End Sub
 
     Private Sub v_normal()
-        grops_v.Image = vk_1
+        vk_icon.Image = vk_1
     End Sub
 
     Private Sub v_click()
@@ -483,11 +483,11 @@ Partial Public Class Form1
     End Sub
 
     Private Sub g_move()
-        grops_g.Image = G_plus_2
+        g_plus_icon.Image = G_plus_2
     End Sub
 
     Private Sub g_normal()
-        grops_g.Image = G_plus_1
+        g_plus_icon.Image = G_plus_1
     End Sub
 
     Private Sub g_click()
@@ -500,11 +500,11 @@ Partial Public Class Form1
     End Sub
 
     Private Sub f_move()
-        grops_f.Image = facebook_2
+        facebook_icon.Image = facebook_2
     End Sub
 
     Private Sub f_normal()
-        grops_f.Image = facebook_1
+        facebook_icon.Image = facebook_1
     End Sub
 
     Private Sub f_click()
@@ -542,14 +542,14 @@ Partial Public Class Form1
         clear_control.Show()
         ' Progress is reset to 0 before the bar is hidden, so the next run starts from empty.
         progress_bar_belrevik.work_progress_bar(0)
-        butt.Hide()
-        butt2.Hide()
+        registry_search_button.Hide()
+        registry_clean_button.Hide()
         ' Items, groups and columns are all cleared, so the next view must rebuild its columns.
         ListView_1.Items.Clear()
         ListView_1.Groups.Clear()
         ListView_1.Columns.Clear()
-        button_clean_file.Hide()
-        button_clean_find.Hide()
+        file_clean_button.Hide()
+        file_search_button.Hide()
         panel_reg_control.Hide()
         progress_bar_belrevik.Hide()
         panel_file_clean.Hide()

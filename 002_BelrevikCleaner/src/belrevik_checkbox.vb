@@ -1,6 +1,6 @@
 ''' <summary>
 ''' A check box of the registry categories: shows text_ beside checkbox.png or checkbox_checked.png as
-''' Form1.che_box_mass(i) stands, toggles it on a click and saves every category's state to "list_reg".
+''' Form1.category_checked(i) stands, toggles it on a click and saves every category's state to "list_reg".
 ''' </summary>
 Public Class belrevik_checkbox
     Inherits System.Windows.Forms.UserControl
@@ -29,14 +29,14 @@ Public Class belrevik_checkbox
     End Sub
 
     Private Sub show_state()
-        Label1.Image = If(Form1.che_box_mass(i), image_2, image_1)
+        Label1.Image = If(Form1.category_checked(i), image_2, image_1)
     End Sub
 
     Private Sub Label1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label1.Click
-        Form1.che_box_mass(i) = Not Form1.che_box_mass(i)
+        Form1.category_checked(i) = Not Form1.category_checked(i)
         show_state()
         My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik Cleaner", "list_reg",
-                                      Form1.che_box_mass.Select(Function(c) CByte(If(c, 1, 0))).ToArray(), Microsoft.Win32.RegistryValueKind.Binary)
+                                      Form1.category_checked.Select(Function(c) CByte(If(c, 1, 0))).ToArray(), Microsoft.Win32.RegistryValueKind.Binary)
     End Sub
 
 #End Region

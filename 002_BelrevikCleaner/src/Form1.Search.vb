@@ -61,7 +61,7 @@ Partial Public Class Form1
                 If IsNumeric(category_text) AndAlso category_text < file_registry_lng.Count Then category_text = file_registry_lng(category_text)
                 Continue For
             End If
-            If category < 0 OrElse category >= che_box_mass.Count OrElse Not che_box_mass(category) Then Continue For
+            If category < 0 OrElse category >= category_checked.Count OrElse Not category_checked(category) Then Continue For
             Dim regKey As RegistryKey = open_key(line, False)
             If regKey IsNot Nothing Then find_invalid(regKey, line, category_text, listview)
             Application.DoEvents()
@@ -137,7 +137,7 @@ Partial Public Class Form1
     ''' <summary>
     ''' Fills str_allKeys_files with a record for the key and each of its values, and with those of its subkeys when
     ''' inAll: records are split by carriage returns and read as the key's full name, "±", and the value name (empty
-    ''' for the key itself), the form that clean_ok passes on to belrevik_reg_file_save.
+    ''' for the key itself), the form that clean_registry_entries passes on to belrevik_reg_file_save.
     ''' </summary>
     Private Sub allKeys_files(ByVal key As RegistryKey, ByVal path As String, ByVal inAll As Boolean)
         str_allKeys_files = ""

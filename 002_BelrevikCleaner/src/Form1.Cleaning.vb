@@ -7,14 +7,14 @@ Partial Public Class Form1
     Private isMouseDown As Boolean
     Private panel_ex As Boolean
     Private back_image As Bitmap
-    Private size2 As Integer
+    Private total_size_kb As Integer
     Private belrevik_reg_file As String
     Private str_allKeys_files As String
 
-    Private Sub clean_ok()
+    Private Sub clean_registry_entries()
         'Create the backup registry file requiment 
         Dim l, j, i As Integer
-        Dim reg_folder(), back_keys As String
+        Dim reg_folder() As String
         Dim file_time As String
         Dim file_reader() As String
         Dim last_clean As String
@@ -31,12 +31,11 @@ Partial Public Class Form1
                         ' skips the row.
                         If ListView_1.Items(i).SubItems.Item(1).Text.Remove(17, ListView_1.Items(i).SubItems.Item(1).Text.Length - 17) = "HKEY_CURRENT_USER" Then
                             allKeys_files(My.Computer.Registry.CurrentUser, ListView_1.Items(i).SubItems.Item(1).Text.Remove(0, 18), True)
-                            back_keys = str_allKeys_files
-                            If Not back_keys = "" Then
+                            If Not str_allKeys_files = "" Then
                                 ' Records are split on carriage returns and each record on "±",
                                 ' which no key name holds, into the key and the value name ("" for
                                 ' the key itself and its default value).
-                                file_reader = str_allKeys_files.ToString.Split(Chr(13))
+                                file_reader = str_allKeys_files.Split(Chr(13))
                                 For j = 0 To file_reader.Count - 1
                                     reg_folder = file_reader(j).Split("±"c)
                                     belrevik_reg_file_save(Microsoft.Win32.RegistryHive.CurrentUser, reg_folder(0), reg_folder(1))
@@ -48,9 +47,8 @@ Partial Public Class Form1
                     If ListView_1.Items(i).SubItems.Item(1).Text.Remove(18, ListView_1.Items(i).SubItems.Item(1).Text.Length - 18) = "HKEY_LOCAL_MACHINE" Then
                         Try
                             allKeys_files(My.Computer.Registry.LocalMachine, ListView_1.Items(i).SubItems.Item(1).Text.Remove(0, 19), True)
-                            back_keys = str_allKeys_files
-                            If Not back_keys = "" Then
-                                file_reader = str_allKeys_files.ToString.Split(Chr(13))
+                            If Not str_allKeys_files = "" Then
+                                file_reader = str_allKeys_files.Split(Chr(13))
                                 For j = 0 To file_reader.Count - 1
                                     reg_folder = file_reader(j).Split("±"c)
                                     belrevik_reg_file_save(Microsoft.Win32.RegistryHive.LocalMachine, reg_folder(0), reg_folder(1))
@@ -62,9 +60,8 @@ Partial Public Class Form1
                     If ListView_1.Items(i).SubItems.Item(1).Text.Remove(17, ListView_1.Items(i).SubItems.Item(1).Text.Length - 17) = "HKEY_CLASSES_ROOT" Then
                         Try
                             allKeys_files(My.Computer.Registry.ClassesRoot, ListView_1.Items(i).SubItems.Item(1).Text.Remove(0, 18), True)
-                            back_keys = str_allKeys_files
-                            If Not back_keys = "" Then
-                                file_reader = str_allKeys_files.ToString.Split(Chr(13))
+                            If Not str_allKeys_files = "" Then
+                                file_reader = str_allKeys_files.Split(Chr(13))
                                 For j = 0 To file_reader.Count - 1
                                     reg_folder = file_reader(j).Split("±"c)
                                     belrevik_reg_file_save(Microsoft.Win32.RegistryHive.ClassesRoot, reg_folder(0), reg_folder(1))
@@ -193,7 +190,7 @@ Partial Public Class Form1
     Private Sub cleaner_clOK(ByVal keys As String)
         My.Computer.Registry.CurrentUser.DeleteSubKeyTree(keys)
     End Sub
-    Private Sub clean_reg_prog()
+    Private Sub find_registry_entries()
         ' Groups are cleared as well, so a rescan does not keep headers from the previous run.
         ListView_1.Items.Clear()
         ListView_1.Groups.Clear()
@@ -203,39 +200,39 @@ Partial Public Class Form1
     Private Sub expand()
         ' panel_ex True means the side panel is currently open, so this branch collapses it.
         If panel_ex = True Then
-            controll_sver_ra.Image.Dispose()
-            controll_sver_ra.Image = New Bitmap(Application.StartupPath & "/images/expand.png")
-            panel_s.Width = 0
+            expand_arrow.Image.Dispose()
+            expand_arrow.Image = New Bitmap(Application.StartupPath & "/images/expand.png")
+            side_panel.Width = 0
             ListView_1.Width = Width - 180
             progress_bar_belrevik.Width = ListView_1.Width
-            controll_sver_ra.Left = Me.Width - controll_sver_ra.Width
+            expand_arrow.Left = Me.Width - expand_arrow.Width
             panel_ex = False
         Else
-            controll_sver_ra.Image.Dispose()
-            controll_sver_ra.Image = New Bitmap(Application.StartupPath & "/images/turn.png")
-            panel_s.Width = 200
+            expand_arrow.Image.Dispose()
+            expand_arrow.Image = New Bitmap(Application.StartupPath & "/images/turn.png")
+            side_panel.Width = 200
             ' Math.Round uses banker's rounding: a width of 901 gives 450. A width of 900 gives
             ' 720 when collapsed and 450 when expanded.
             ListView_1.Width = Math.Round(Me.Width / 2)
             progress_bar_belrevik.Width = ListView_1.Width
-            controll_sver_ra.Left = panel_s.Left - controll_sver_ra.Width
+            expand_arrow.Left = side_panel.Left - expand_arrow.Width
             panel_ex = True
         End If
     End Sub
 
-    Private Sub sregistry_control()
+    Private Sub registry_control_MouseMove()
         registry_control.BackgroundImage = back_image
     End Sub
-    Private Sub sregistry_control2()
+    Private Sub registry_control_MouseLeave()
         registry_control.BackgroundImage = Nothing
     End Sub
 
-    Private Sub clea_control_click()
+    Private Sub show_file_cleaner()
         ListView_1.FullRowSelect = True
         ListView_1.GridLines = True
         ListView_1.HideSelection = False
         ListView_1.MultiSelect = False
-        ' Check boxes drive which rows clean_ok deletes. MultiSelect False is what add_to_ex
+        ' Check boxes drive which rows clean_files deletes. MultiSelect False is what add_file_to_exceptions
         ' depends on.
         ListView_1.CheckBoxes = True
         ListView_1.View = View.Details
@@ -244,15 +241,15 @@ Partial Public Class Form1
         ListView_1.Columns.Add(lang(9))
         ListView_1.Columns.Add(lang(10))
         ListView_1.ShowItemToolTips = True
-        ListView_1.ContextMenuStrip = contex
+        ListView_1.ContextMenuStrip = file_menu
         ' Joined once however often the view is visited: removing a handler that is not joined does nothing. The
         ' removal finds the handler because select_items has the event's own signature.
         RemoveHandler ListView_1.MouseDoubleClick, AddressOf select_items
         AddHandler ListView_1.MouseDoubleClick, AddressOf select_items
 
 
-        button_clean_find.Show()
-        button_clean_file.Show()
+        file_search_button.Show()
+        file_clean_button.Show()
 
         ListView_1.Show()
         clear_control.Hide()
@@ -264,14 +261,14 @@ Partial Public Class Form1
         panel_file_clean.Show()
 
 
-        ListView_1.ContextMenuStrip = contex
+        ListView_1.ContextMenuStrip = file_menu
         button_up.Show()
     End Sub
-    Private Sub button_clean_ok()
+    Private Sub find_files()
         ListView_1.Items.Clear()
         belrevik_file_core(Application.StartupPath & "\belrevik files base.mrf", ListView_1)
     End Sub
-    Private Sub add_to_ex()
+    Private Sub add_file_to_exceptions()
         ' MultiSelect is False, so at most one index is visited. The item is written out before
         ' RemoveAt, while index i still points at it.
         For Each i As Integer In ListView_1.SelectedIndices
@@ -299,10 +296,10 @@ Partial Public Class Form1
 
     Private Sub cleaner_mad()
     End Sub
-    Private Sub clea_control()
+    Private Sub clear_control_MouseMove()
         clear_control.BackgroundImage = back_image
     End Sub
-    Private Sub clea_control2()
+    Private Sub clear_control_MouseLeave()
         clear_control.BackgroundImage = Nothing
     End Sub
 
@@ -344,7 +341,7 @@ Partial Public Class Form1
     ''' children, and deeper folders are never read. GetDirectories is not guarded, so one
     ''' unreadable folder aborts the whole scan.
     ''' </summary>
-    Private Sub te(ByVal str As String, ByVal format As String)
+    Private Sub list_folder_tree(ByVal str As String, ByVal format As String)
         file_list(str, format)
         For Each dr As String In My.Computer.FileSystem.GetDirectories(str)
             For Each dr2 As String In My.Computer.FileSystem.GetDirectories(dr)
@@ -368,7 +365,7 @@ Partial Public Class Form1
         group.Name = grops
         group.Header = grops
 
-        Dim fileName As String = ""
+        Dim size_kb As String = ""
         Dim directory As New DirectoryInfo(str)
         Dim dirFiles As FileInfo() = directory.GetFiles(format)
         Dim dirfile As FileInfo
@@ -377,11 +374,11 @@ Partial Public Class Form1
             myItem = New ListViewItem("item1", group)
             ' Size in kilobytes with Math.Round's banker's rounding: 1536 bytes gives 2 and 2560
             ' bytes gives 2.
-            fileName = Math.Round(dirfile.Length / 1024).ToString
+            size_kb = Math.Round(dirfile.Length / 1024).ToString
             ' Replaces the "item1" placeholder text given to the constructor.
             myItem.Text = dirfile.FullName
-            ' The string is converted back to a number when it is added to size2.
-            size2 = size2 + fileName
+            ' The string is converted back to a number when it is added to total_size_kb.
+            total_size_kb = total_size_kb + size_kb
             ListView_1.Items.Add(myItem)
         Next dirfile
     End Sub
@@ -394,7 +391,7 @@ Partial Public Class Form1
             If inAll = True Then
                 For Each sk In myRegistry.GetSubKeyNames
                     Application.DoEvents()
-                    allKeys(key, path & "\" & sk, listview, True)
+                    list_values(key, path & "\" & sk, listview, True)
                 Next sk
             End If
             Dim j As Integer

@@ -18,7 +18,7 @@ Partial Public Class Form1
     ''' 65535 each increment raises OverflowException, the inner Catch swallows it, and the count
     ''' stays at 65535.
     ''' </summary>
-    Public Function all_Keys(ByVal key As RegistryKey, ByVal path As String, ByVal listview As ListView, ByVal inAll As Boolean)
+    Public Function count_values(ByVal key As RegistryKey, ByVal path As String, ByVal listview As ListView, ByVal inAll As Boolean)
         Dim j As UInt16
         Try
             Dim regKey As RegistryKey
@@ -31,7 +31,7 @@ Partial Public Class Form1
                 For Each StrSubKey In regKey.GetSubKeyNames
                     Application.DoEvents()
                     ' Subkeys are counted before this key's own values.
-                    j += all_Keys(key, path + "\" + StrSubKey, listview, True)
+                    j += count_values(key, path + "\" + StrSubKey, listview, True)
                 Next
             End If
             For i = 0 To regKey.ValueCount - 1
@@ -47,7 +47,7 @@ Partial Public Class Form1
         End Try
         Return j
     End Function
-    Public Sub allKeys(ByVal key As RegistryKey, ByVal path As String, ByVal listview As ListView, ByVal inAll As Boolean)
+    Public Sub list_values(ByVal key As RegistryKey, ByVal path As String, ByVal listview As ListView, ByVal inAll As Boolean)
         Try
             Dim regKey As RegistryKey
             Dim StrSubKey As String
@@ -56,7 +56,7 @@ Partial Public Class Form1
                 Dim i As Integer
                 For Each StrSubKey In regKey.GetSubKeyNames
                     Application.DoEvents()
-                    allKeys(key, path + "\" + StrSubKey, listview, True)
+                    list_values(key, path + "\" + StrSubKey, listview, True)
                 Next
             End If
             For i = 0 To regKey.ValueCount - 1
@@ -84,7 +84,7 @@ Partial Public Class Form1
                 Dim i As Integer
                 For Each StrSubKey In regKey.GetSubKeyNames
                     Application.DoEvents()
-                    allKeys(key, path + "\" + StrSubKey, listview, True)
+                    list_values(key, path + "\" + StrSubKey, listview, True)
                 Next
             End If
             For i = 0 To regKey.ValueCount - 1
@@ -103,11 +103,11 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Recursion goes through allKeys_, so subkey values reach txt too. txt is a form field that is
+    ''' Recursion goes through export_values, so subkey values reach txt too. txt is a form field that is
     ''' never cleared, so each file holds everything built since the form was created. A missing key
     ''' writes nothing.
     ''' </summary>
-    Public Sub allKeys_(ByVal key As RegistryKey, ByVal path As String, ByVal listview As ListView, ByVal inAll As Boolean)
+    Public Sub export_values(ByVal key As RegistryKey, ByVal path As String, ByVal listview As ListView, ByVal inAll As Boolean)
         Dim regKey As RegistryKey = key.OpenSubKey(path) 'поиск директирии
         If regKey Is Nothing Then Exit Sub
         If inAll = True Then
@@ -115,7 +115,7 @@ Partial Public Class Form1
             Dim i As Integer
             For Each StrSubKey In regKey.GetSubKeyNames
                 Application.DoEvents()
-                allKeys_(key, path + "\" + StrSubKey, listview, True)
+                export_values(key, path + "\" + StrSubKey, listview, True)
             Next
         End If
         Dim Res() As String
