@@ -216,7 +216,7 @@ Public Class CleanerTests
         SearchFiles()
         Assert.Equal({listed, deeper}, Rows().Select(Function(r) r.SubItems(1).Text).OrderBy(Function(p) p).ToArray())
         ' After Back and a second visit, one double-click still shows the row's details once.
-        ClickOn(Member(Of Belrevik_up)("button_up").pich)
+        ClickOn(Member(Of Belrevik_up)("button_up").picture)
         SearchFiles()
         Using boxes As New MessageBoxes
             Dim view As ListView = Member(Of ListView)("ListView_1")
@@ -262,7 +262,7 @@ Public Class CleanerTests
         Assert.Single(Rows())
         Assert.Contains(run_key & "±gone", File.ReadAllLines(Path.Combine(belrevik, "Exception file", "Keys exception.mfebase")))
 
-        ClickOn(Member(Of Belrevik_up)("button_up").pich)
+        ClickOn(Member(Of Belrevik_up)("button_up").picture)
         Dim file_name As String = Plant("temp/a.tmp")
         Environment.SetEnvironmentVariable("TEMP", Path.GetDirectoryName(file_name))
         f.program_list_boolean(0) = True

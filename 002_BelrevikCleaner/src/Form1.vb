@@ -521,9 +521,9 @@ Partial Public Class Form1
         ' This must follow the placement of belrevik_sett, because the X position is taken from its
         ' right edge.
         button_up.Location = New Point(belrevik_sett.Left + belrevik_sett.Width + 5, 0)
-        AddHandler button_up.pich.MouseClick, AddressOf up_clik
+        AddHandler button_up.picture.MouseClick, AddressOf up_click
         Controls.Add(button_up)
-        ' The button starts hidden, and up_clik hides it again when returning to the start screen.
+        ' The button starts hidden, and up_click hides it again when returning to the start screen.
         button_up.Hide()
     End Sub
 
@@ -531,7 +531,7 @@ Partial Public Class Form1
     ''' This returns to the start screen: the result views are hidden and the two main icons are
     ''' shown again.
     ''' </summary>
-    Private Sub up_clik()
+    Private Sub up_click()
 
         button_up.Hide()
 

@@ -30,8 +30,8 @@ Public Class Setting
             ' The button is off until backups are found, which keeps Button1_Click from indexing an
             ' empty file list or listing a missing folder.
             Button1.Enabled = False
-            Dim FOLDER As String() = System.IO.Directory.GetFiles(System.Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\" & "Belrevik\Registry backup")
-            If FOLDER.Count > 0 Then Button1.Enabled = True
+            Dim backups As String() = System.IO.Directory.GetFiles(System.Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\" & "Belrevik\Registry backup")
+            If backups.Count > 0 Then Button1.Enabled = True
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
@@ -40,18 +40,18 @@ Public Class Setting
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        Dim FOLDER As String() = System.IO.Directory.GetFiles(System.Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\" & "Belrevik\Registry backup")
+        Dim backups As String() = System.IO.Directory.GetFiles(System.Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\" & "Belrevik\Registry backup")
         ' The last path after sorting is restored as the newest backup, so backup file names must
         ' sort in time order.
-        Array.Sort(FOLDER)
-        Dim line As String() = IO.File.ReadAllLines(FOLDER(FOLDER.Count - 1))
+        Array.Sort(backups)
+        Dim line As String() = IO.File.ReadAllLines(backups(backups.Count - 1))
         ' A backup with fewer than 6 lines is rejected.
         If line.Count < 6 Then
             MsgBox(Form1.lang(34))
             Exit Sub
         End If
         If MsgBox(Form1.lang(30) & " " & line(1), MsgBoxStyle.OkCancel) = MsgBoxResult.Ok Then
-            Form1.belrevik_reg_file_open(FOLDER(FOLDER.Count - 1), 0)
+            Form1.belrevik_reg_file_open(backups(backups.Count - 1), 0)
         Else
             Exit Sub
         End If

@@ -39,18 +39,18 @@ Public Class Belrevik_list_cleaner
 
             For i = 0 To names.Count - 1
                 If Not names(i) = Nothing Then
-                    Dim p As New belrevik_checkbox_program
-                    Dim pancha As New Panel
-                    pancha.Size = New Size(50, 10)
-                    p.i = id(i).Split("|"c)
-                    p.Size = New Size(50, 20)
-                    p.text_ = names(i)
-                    p.Dock = DockStyle.Top
+                    Dim checkbox As New belrevik_checkbox_program
+                    Dim spacer As New Panel
+                    spacer.Size = New Size(50, 10)
+                    checkbox.i = id(i).Split("|"c)
+                    checkbox.Size = New Size(50, 20)
+                    checkbox.text_ = names(i)
+                    checkbox.Dock = DockStyle.Top
                     ' With Dock Top, later controls sit above earlier ones, so the heading goes on
                     ' top and entries show in reverse order.
-                    pancha.Dock = DockStyle.Top
-                    MyClass.Controls.Add(p)
-                    MyClass.Controls.Add(pancha)
+                    spacer.Dock = DockStyle.Top
+                    MyClass.Controls.Add(checkbox)
+                    MyClass.Controls.Add(spacer)
                 End If
             Next
             Dim text_name As New Label

@@ -2,8 +2,8 @@ Public Class belrevik_mini
 
 #Region " Fields "
 
-    Dim minima As New Bitmap(Application.StartupPath & "/images/mini.png")
-    Dim minima_2 As New Bitmap(Application.StartupPath & "/images/mini_move.png")
+    Dim mini_image As New Bitmap(Application.StartupPath & "/images/mini.png")
+    Dim mini_image_2 As New Bitmap(Application.StartupPath & "/images/mini_move.png")
 
 #End Region
 
@@ -18,18 +18,18 @@ Public Class belrevik_mini
         Me.DoubleBuffered = True
         ' Unlike the settings button, the image is not stretched, so both images should match this
         ' size.
-        Me.Size = New Size(minima.Width, minima.Height)
-        PictureBox1.Image = minima
+        Me.Size = New Size(mini_image.Width, mini_image.Height)
+        PictureBox1.Image = mini_image
     End Sub
 
 
     Private Sub PictureBox1_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox1.MouseLeave
-        PictureBox1.Image = minima
+        PictureBox1.Image = mini_image
     End Sub
 
 
     Private Sub PictureBox1_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseMove
-        PictureBox1.Image = minima_2
+        PictureBox1.Image = mini_image_2
     End Sub
 
 #End Region

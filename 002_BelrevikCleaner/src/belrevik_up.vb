@@ -8,7 +8,7 @@ Public Class Belrevik_up
     ''' <summary>
     ''' Created in code, not by the designer, and only added to the control on Load.
     ''' </summary>
-    Public pich As New PictureBox
+    Public picture As New PictureBox
 
 
 #End Region
@@ -17,13 +17,13 @@ Public Class Belrevik_up
 #Region " Form Functions "
 #Region " Private Functions "
 
-    Private Sub MOVE_()
-        pich.Image = up_move
+    Private Sub picture_MouseMove()
+        picture.Image = up_move
     End Sub
 
 
-    Private Sub Leave_()
-        pich.Image = up
+    Private Sub picture_MouseLeave()
+        picture.Image = up
 
     End Sub
 
@@ -37,12 +37,12 @@ Public Class Belrevik_up
         Me.DoubleBuffered = True
         Me.Size = New Size(up.Width, up.Height)
 
-        pich.Image = up
+        picture.Image = up
         ' VB allows these handlers to omit the event's parameters.
-        AddHandler pich.MouseMove, AddressOf MOVE_
-        AddHandler pich.MouseLeave, AddressOf Leave_
-        pich.Dock = DockStyle.Fill
-        MyClass.Controls.Add(pich)
+        AddHandler picture.MouseMove, AddressOf picture_MouseMove
+        AddHandler picture.MouseLeave, AddressOf picture_MouseLeave
+        picture.Dock = DockStyle.Fill
+        MyClass.Controls.Add(picture)
 
     End Sub
 

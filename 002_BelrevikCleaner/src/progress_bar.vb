@@ -2,8 +2,8 @@ Public Class progress_bar
 
 #Region " Fields "
 
-    Dim progres_image As New Bitmap(Application.StartupPath & "/images/progress_bar.png")
-    Dim progres_image_2 As New Bitmap(Application.StartupPath & "/images/progress_bar_2.png")
+    Dim progress_image As New Bitmap(Application.StartupPath & "/images/progress_bar.png")
+    Dim progress_image_2 As New Bitmap(Application.StartupPath & "/images/progress_bar_2.png")
     Dim lbl As New Label
 
 #End Region
@@ -17,7 +17,7 @@ Public Class progress_bar
     Private Sub progress_bar_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 
         Me.DoubleBuffered = True
-        PictureBox1.BackgroundImage = progres_image
+        PictureBox1.BackgroundImage = progress_image
         PictureBox1.BackgroundImageLayout = ImageLayout.Stretch
         lbl.AutoSize = False
         lbl.TextAlign = ContentAlignment.MiddleCenter
@@ -47,8 +47,7 @@ Public Class progress_bar
         Else
             ' Fill width is value percent of the width: 37 on a 253-pixel bar gives Int(93.61) =
             ' 93 pixels.
-            Dim progres_image_b As New Bitmap(progres_image_2, Int(value * Me.Width / 100), Me.Height)
-            PictureBox1.Image = progres_image_b
+            PictureBox1.Image = New Bitmap(progress_image_2, Int(value * Me.Width / 100), Me.Height)
         End If
     End Sub
 
