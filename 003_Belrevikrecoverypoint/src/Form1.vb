@@ -3,11 +3,11 @@ Imports Microsoft.WindowsAPICodePack.Taskbar
 
 Public Class Form1
     Public ListView_1 As New ListView
-    Private toll_2 As New ToolStripMenuItem
-    Public name_point, RestorePointType, EventType_ As String
-    Private oConte As New ContextMenuStrip
+    Private delete_item As New ToolStripMenuItem
+    Public point_description, RestorePointType, EventType As String
+    Private context_menu As New ContextMenuStrip
     Public language() As String
-    Private folder As String = "Ru-ru"
+    Private language_folder As String = "Ru-ru"
 
     ''' <summary>
     ''' Called with a restore point's SequenceNumber; it returns 0 on success. remove_point drops the
@@ -19,16 +19,16 @@ Public Class Form1
         SRRemoveRestorePoint(index)
     End Sub
 
-    Public Sub select_listviwer()
+    Public Sub select_listview()
         ' The menu strip holds the settings menu and the create item; a third item is the delete
         ' entry, which is removed and re-added so at most one exists.
         If MenuStrip1.Items.Count = 3 Then MenuStrip1.Items.RemoveAt(2)
         Dim ListViewSelected = ListView_1.SelectedIndices
         If ListViewSelected.Count <> 0 Then
-            If ListViewSelected.Count = 1 Then toll_2.Text = language(50) Else toll_2.Text = language(50) & " (" & ListViewSelected.Count & ")"
-            MenuStrip1.Items.Add(toll_2)
-            RemoveHandler toll_2.Click, AddressOf click_menu
-            AddHandler toll_2.Click, AddressOf click_menu
+            If ListViewSelected.Count = 1 Then delete_item.Text = language(50) Else delete_item.Text = language(50) & " (" & ListViewSelected.Count & ")"
+            MenuStrip1.Items.Add(delete_item)
+            RemoveHandler delete_item.Click, AddressOf click_menu
+            AddHandler delete_item.Click, AddressOf click_menu
         End If
     End Sub
 
@@ -150,15 +150,15 @@ Public Class Form1
         Try
             ' "en-EN" when the key or the value is missing; the result names the subfolder under
             ' "language".
-            folder = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik", "language", "en-EN"), "en-EN")
+            language_folder = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik", "language", "en-EN"), "en-EN")
             ' Each line is one entry, indexed by line; this form reads entries 50 to 73, so the
             ' file needs at least 74 lines.
-            language = System.IO.File.ReadAllLines(Application.StartupPath & "\language\" & folder & "\msfdf.lng")
-            name_point = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik recovery point", "Description", "Belrevik recovery point"), "Belrevik recovery point")
+            language = System.IO.File.ReadAllLines(Application.StartupPath & "\language\" & language_folder & "\msfdf.lng")
+            point_description = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik recovery point", "Description", "Belrevik recovery point"), "Belrevik recovery point")
             ' Stored as strings and passed unchanged to CreateRestorePoint; 18 matches a case in
-            ' point_type and 100 one in EventType.
+            ' point_type_name and 100 one in event_type_name.
             RestorePointType = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik recovery point", "Restore Point Type", 18), 18)
-            EventType_ = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik recovery point", "Event Type", 100), 100)
+            EventType = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik recovery point", "Event Type", 100), 100)
         Catch err As Exception
             MsgBox(err.Message & vbCrLf & "Error loading settings 0x1", MsgBoxStyle.Critical)
             Me.Close()
@@ -168,7 +168,7 @@ Public Class Form1
         If My.Application.CommandLineArgs.Count > 0 Then
             Select Case My.Application.CommandLineArgs(0)
                 Case "/new_point"
-                    recovery_point()
+                    create_point()
                 Case "/del_all_point"
                     del_all_point()
                 Case "/del_old_point"
@@ -181,20 +181,20 @@ Public Class Form1
             Try
                 'Создание меню
                 Dim SettingsStrip As New ToolStripMenuItem With {.Text = language(53)}
-                Dim ExitItem As New ToolStripMenuItem With {.Text = language(54)}
-                AddHandler ExitItem.Click, AddressOf show_setting
+                Dim SettingsItem As New ToolStripMenuItem With {.Text = language(54)}
+                AddHandler SettingsItem.Click, AddressOf show_setting
+                SettingsStrip.DropDownItems.Add(SettingsItem)
+                Dim AboutItem As New ToolStripMenuItem With {.Text = language(55)}
+                AddHandler AboutItem.Click, AddressOf show_about
+                SettingsStrip.DropDownItems.Add(AboutItem)
+                Dim ExitItem As New ToolStripMenuItem With {.Text = language(56)}
                 SettingsStrip.DropDownItems.Add(ExitItem)
-                Dim ExitMenu2 As New ToolStripMenuItem With {.Text = language(55)}
-                AddHandler ExitMenu2.Click, AddressOf show_about
-                SettingsStrip.DropDownItems.Add(ExitMenu2)
-                Dim ExitMenu5 As New ToolStripMenuItem With {.Text = language(56)}
-                SettingsStrip.DropDownItems.Add(ExitMenu5)
-                AddHandler ExitMenu5.Click, AddressOf exit_application
-                SettingsStrip.DropDownItems.Add(ExitMenu5)
+                AddHandler ExitItem.Click, AddressOf exit_application
+                SettingsStrip.DropDownItems.Add(ExitItem)
                 MenuStrip1.Items.Add(SettingsStrip)
-                Dim MenuItem_1 As New ToolStripMenuItem With {.Text = language(57)}
-                MenuStrip1.Items.Add(MenuItem_1)
-                AddHandler MenuItem_1.Click, AddressOf recovery_point2
+                Dim CreateItem As New ToolStripMenuItem With {.Text = language(57)}
+                MenuStrip1.Items.Add(CreateItem)
+                AddHandler CreateItem.Click, AddressOf create_point_from_menu
                 'Форма вывода точек
                 recovery_point_list(ListView_1)
                 With ListView_1
@@ -205,11 +205,11 @@ Public Class Form1
                     .MultiSelect = False
                     .View = View.Details
                     .Dock = DockStyle.Fill
-                    .ContextMenuStrip = oConte
+                    .ContextMenuStrip = context_menu
                     .MultiSelect = True
                 End With
-                AddHandler ListView_1.ItemSelectionChanged, AddressOf select_listviwer
-                AddHandler oConte.Opening, AddressOf load_menu
+                AddHandler ListView_1.ItemSelectionChanged, AddressOf select_listview
+                AddHandler context_menu.Opening, AddressOf load_menu
 
                 Panel1.Controls.Add(ListView_1)
             Catch err As Exception
@@ -221,13 +221,13 @@ Public Class Form1
 
 
     Public Sub load_menu()
-        oConte.Items.Clear()
+        context_menu.Items.Clear()
         Dim ListViewSelected = ListView_1.SelectedIndices
-        Dim toll As New ToolStripMenuItem
+        Dim delete_context_item As New ToolStripMenuItem
         ' With no selection the Else branch runs and the text ends in " (0)".
-        If ListViewSelected.Count = 1 Then toll.Text = language(50) Else toll.Text = language(50) & " (" & ListViewSelected.Count & ")"
-        AddHandler toll.Click, AddressOf click_menu
-        oConte.Items.Add(toll)
+        If ListViewSelected.Count = 1 Then delete_context_item.Text = language(50) Else delete_context_item.Text = language(50) & " (" & ListViewSelected.Count & ")"
+        AddHandler delete_context_item.Click, AddressOf click_menu
+        context_menu.Items.Add(delete_context_item)
     End Sub
 
     Public Sub click_menu()
@@ -235,7 +235,7 @@ Public Class Form1
         Dialog1.Show()
     End Sub
 
-    Public Sub recovery_point2()
+    Public Sub create_point_from_menu()
         Try
             ' Taskbar progress is set only where the platform supports it.
             If TaskbarManager.IsPlatformSupported Then
@@ -249,9 +249,9 @@ Public Class Form1
             Dim oOptions As New ObjectGetOptions
             Dim oProcess As New ManagementClass(oScope, oPath, oOptions)
             Dim oInParams As ManagementBaseObject = oProcess.GetMethodParameters("CreateRestorePoint")
-            oInParams("Description") = name_point
+            oInParams("Description") = point_description
             oInParams("RestorePointType") = RestorePointType
-            oInParams("EventType") = EventType_
+            oInParams("EventType") = EventType
             Dim oOutParams As ManagementBaseObject = oProcess.InvokeMethod("CreateRestorePoint", oInParams, Nothing)
 
             ' Cleared before relisting because recovery_point_list adds its five columns again.
@@ -273,7 +273,7 @@ Public Class Form1
         End Try
     End Sub
 
-    Public Sub recovery_point()
+    Public Sub create_point()
         Try
             Dialog1.Label1.Text = language(59)
             Dialog1.Show()
@@ -282,9 +282,9 @@ Public Class Form1
             Dim oOptions As New ObjectGetOptions
             Dim oProcess As New ManagementClass(oScope, oPath, oOptions)
             Dim oInParams As ManagementBaseObject = oProcess.GetMethodParameters("CreateRestorePoint")
-            oInParams("Description") = name_point
+            oInParams("Description") = point_description
             oInParams("RestorePointType") = RestorePointType
-            oInParams("EventType") = EventType_
+            oInParams("EventType") = EventType
             Dim oOutParams As ManagementBaseObject = oProcess.InvokeMethod("CreateRestorePoint", oInParams, Nothing)
             If oOutParams("ReturnValue") <> 0 Then Throw New ComponentModel.Win32Exception(CInt(oOutParams("ReturnValue")))
             Dialog1.Close()
@@ -299,25 +299,24 @@ Public Class Form1
     ''' Columns are added on every call, so callers must clear Columns and Items first or the
     ''' headers repeat. The WMI query sits outside the Try, so its failure goes to the caller.
     ''' </summary>
-    Public Sub recovery_point_list(ByVal control_listViwe As ListView)
+    Public Sub recovery_point_list(ByVal list_view As ListView)
         Dim objWMIService = GetObject("winmgmts:root/default")
         Dim objRestorePoints = objWMIService.InstancesOf("SystemRestore")
-        control_listViwe.Columns.Add(language(61))
-        control_listViwe.Columns.Add(language(62))
-        control_listViwe.Columns.Add(language(63))
-        control_listViwe.Columns.Add(language(64))
-        control_listViwe.Columns.Add(language(65))
+        list_view.Columns.Add(language(61))
+        list_view.Columns.Add(language(62))
+        list_view.Columns.Add(language(63))
+        list_view.Columns.Add(language(64))
+        list_view.Columns.Add(language(65))
         Try
             For Each objRestorePoint In objRestorePoints
                 ' Five elements, one per column added above.
                 Dim arr(4) As String
                 arr(0) = objRestorePoint.SequenceNumber
                 arr(1) = objRestorePoint.Description
-                arr(2) = times(objRestorePoint.CreationTime)
-                arr(3) = Me.point_type(objRestorePoint.RestorePointType)
-                arr(4) = Me.EventType(objRestorePoint.EventType)
-                Dim values As String() = arr
-                control_listViwe.Items.Add(New ListViewItem(values))
+                arr(2) = point_time(objRestorePoint.CreationTime)
+                arr(3) = Me.point_type_name(objRestorePoint.RestorePointType)
+                arr(4) = Me.event_type_name(objRestorePoint.EventType)
+                list_view.Items.Add(New ListViewItem(arr))
                 Application.DoEvents()
                 'По всем точкам востановления
             Next
@@ -326,7 +325,7 @@ Public Class Form1
             Me.Close()
         End Try
     End Sub
-    Private Function times(ByVal str As String) As String
+    Private Function point_time(ByVal str As String) As String
         If str = Nothing Then
             Return Nothing
         Else
@@ -336,12 +335,12 @@ Public Class Form1
             ' The moment is moved 4 hours on, date included, so 22:00 on the 14th shows as 2:00 on
             ' the 15th.
             str = Date.ParseExact(str.Substring(0, 14), "yyyyMMddHHmmss", Globalization.CultureInfo.InvariantCulture).AddHours(4).ToString("yyyyMMddHHmmss")
-            Dim i As Integer = CInt(CStr(str.Chars(8)) & str.Chars(9))
-            Return (str.Chars(6) & str.Chars(7) & "." & str.Chars(4) & str.Chars(5) & "." & str.Chars(0) & str.Chars(1) & str.Chars(2) & str.Chars(3) & " " & i.ToString & ":" & str.Chars(10) & str.Chars(11) & ":" & str.Chars(12) & str.Chars(13))
+            Dim hour As Integer = CInt(CStr(str.Chars(8)) & str.Chars(9))
+            Return (str.Chars(6) & str.Chars(7) & "." & str.Chars(4) & str.Chars(5) & "." & str.Chars(0) & str.Chars(1) & str.Chars(2) & str.Chars(3) & " " & hour.ToString & ":" & str.Chars(10) & str.Chars(11) & ":" & str.Chars(12) & str.Chars(13))
         End If
     End Function
-    Private Function point_type(ByVal str As UInt16) As Object
-        Select Case str
+    Private Function point_type_name(ByVal code As UInt16) As Object
+        Select Case code
             Case 0
                 Return language(66)
             Case 1
@@ -360,8 +359,8 @@ Public Class Form1
                 Return language(71)
         End Select
     End Function
-    Private Function EventType(ByVal str As UInt16) As Object
-        Select Case str
+    Private Function event_type_name(ByVal code As UInt16) As Object
+        Select Case code
             Case 100
                 Return language(72)
             Case 103

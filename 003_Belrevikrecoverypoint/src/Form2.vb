@@ -9,10 +9,10 @@ Public Class Form2
     Inherits System.Windows.Forms.Form
 
     Private Const key As String = "HKEY_CURRENT_USER\Software\belrevik\Belrevik recovery point"
-    ''' <summary>The restore point types that Form1.point_type names, with their language lines.</summary>
+    ''' <summary>The restore point types that Form1.point_type_name names, with their language lines.</summary>
     Private ReadOnly point_types As Integer() = {0, 1, 12, 11, 18}
     Private ReadOnly point_type_lines As Integer() = {66, 67, 68, 69, 70}
-    ''' <summary>The event types that Form1.EventType names, with their language lines.</summary>
+    ''' <summary>The event types that Form1.event_type_name names, with their language lines.</summary>
     Private ReadOnly event_types As Integer() = {100, 101}
     Private ReadOnly event_type_lines As Integer() = {72, 73}
 
@@ -65,9 +65,9 @@ Public Class Form2
         Registry.SetValue(key, "Description", TextBox1.Text, RegistryValueKind.String)
         Registry.SetValue(key, "Restore Point Type", point_type, RegistryValueKind.String)
         Registry.SetValue(key, "Event Type", event_type, RegistryValueKind.String)
-        Form1.name_point = TextBox1.Text
+        Form1.point_description = TextBox1.Text
         Form1.RestorePointType = point_type
-        Form1.EventType_ = event_type
+        Form1.EventType = event_type
         Close()
     End Sub
 
