@@ -11,7 +11,7 @@ Public Class DamagedShortcutsTests
         WriteShortcut(Path.Combine(dir, "broken.lnk"), Path.Combine(dir, "gone.txt"))
         Using f As Form1 = ShortcutsForm()
             f.Show()
-            f.all_folder(dir)
+            f.scan_folder(dir)
             Assert.Equal(1, f.ListView1.Items.Count)
             Dim row As ListViewItem = f.ListView1.Items(0)
             Assert.Equal("broken", row.SubItems(0).Text)
@@ -30,7 +30,7 @@ Public Class DamagedShortcutsTests
         WriteShortcut(Path.Combine(inner, "deep.lnk"), Path.Combine(inner, "gone"))
         Using f As Form1 = ShortcutsForm()
             f.Show()
-            f.all_folder(dir)
+            f.scan_folder(dir)
             Assert.Equal(1, f.ListView1.Items.Count)
             Assert.Equal(Path.Combine(inner, "deep.lnk"), f.ListView1.Items(0).SubItems(1).Text)
             Assert.Equal(f.language(8) & " 1", f.Label1.Text)
@@ -46,7 +46,7 @@ Public Class DamagedShortcutsTests
         WriteShortcut(Path.Combine(dir, "c.lnk"), Path.Combine(dir, "gone3"))
         Using f As Form1 = ShortcutsForm()
             f.Show()
-            f.all_folder(dir)
+            f.scan_folder(dir)
             For Each row As ListViewItem In f.ListView1.Items
                 row.Checked = row.SubItems(0).Text <> "b"
             Next
@@ -68,7 +68,7 @@ Public Class DamagedShortcutsTests
         File.Delete(log)
         Using f As Form1 = ShortcutsForm()
             f.Show()
-            f.all_folder(dir)
+            f.scan_folder(dir)
             f.ListView1.Items(0).Selected = True
             f.ListView1.ContextMenuStrip.Show()
             f.ListView1.ContextMenuStrip.Items(0).PerformClick()
@@ -83,7 +83,7 @@ Public Class DamagedShortcutsTests
         Using f As Form1 = ShortcutsForm()
             f.Button2.Enabled = True
             f.Button2.PerformClick()
-            f.all_folder(dir)
+            f.scan_folder(dir)
             Assert.Equal(0, f.ListView1.Items.Count)
             Assert.Equal(f.language(12), f.Label4.Text)
         End Using

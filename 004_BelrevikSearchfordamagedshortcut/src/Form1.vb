@@ -5,32 +5,32 @@ Imports System.Threading
 
 Public Class Form1
 
-    Dim x_stop As Boolean = False
+    Dim stop_scan As Boolean = False
 
     Public language() As String
 
 
-    Dim folder As String
+    Dim language_folder As String
 
 
-    Private oContext As New ContextMenuStrip
+    Private context_menu As New ContextMenuStrip
 
-    Dim all_size As UInteger
-    Dim all_size_file As UInteger
-    Dim time_n As Integer
+    Dim folder_count As UInteger
+    Dim shortcut_count As UInteger
+    Dim scan_start_time As Integer
 
     Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
-        x_stop = True
+        stop_scan = True
 
     End Sub
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             'читаем значение реестра
-            folder = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik", "language", "en-EN"), "en-EN")
+            language_folder = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik", "language", "en-EN"), "en-EN")
             ' Lines are read by position; indexes 0 to 18 are used across the form.
-            language = IO.File.ReadAllLines(Application.StartupPath & "\language\" & folder & "\msfds.lng")
+            language = IO.File.ReadAllLines(Application.StartupPath & "\language\" & language_folder & "\msfds.lng")
             Button4.Text = language(13)
             Text = "Belrevik Search for damaged shortcuts"
 
@@ -38,11 +38,11 @@ Public Class Form1
                 .HeaderStyle = ColumnHeaderStyle.Clickable
                 .FullRowSelect = True
                 .GridLines = True
-                .HideSelection = 0
-                .MultiSelect = 0
+                .HideSelection = False
+                .MultiSelect = False
                 .View = View.Details
                 .Dock = DockStyle.Fill
-                .ContextMenuStrip = oContext
+                .ContextMenuStrip = context_menu
                 .MultiSelect = True
                 .CheckBoxes = True
             End With
@@ -54,11 +54,11 @@ Public Class Form1
             ListView1.Columns.Add(language(5))
             ListView1.Columns.Add(language(6))
 
-            oContext.RenderMode = ToolStripRenderMode.System
+            context_menu.RenderMode = ToolStripRenderMode.System
 
 
             ' The menu is rebuilt on every opening so its count matches the current selection.
-            AddHandler oContext.Opening, AddressOf open_con
+            AddHandler context_menu.Opening, AddressOf open_context
 
 
             Label1.Text = ""
@@ -74,26 +74,26 @@ Public Class Form1
 
     End Sub
 
-    Private Sub open_con()
+    Private Sub open_context()
 
-        oContext.Items.Clear()
+        context_menu.Items.Clear()
 
-        Dim oMenuItem As New ToolStripMenuItem
-        oMenuItem.Text = language(7)
+        Dim explorer_item As New ToolStripMenuItem
+        explorer_item.Text = language(7)
         Dim selected As ListView.SelectedIndexCollection
         selected = Me.ListView1.SelectedIndices
         If selected.Count > 1 Then
-            oMenuItem.Text &= " (" & selected.Count & ")"
+            explorer_item.Text &= " (" & selected.Count & ")"
         End If
-        oContext.Items.Add(oMenuItem)
+        context_menu.Items.Add(explorer_item)
 
-        AddHandler oMenuItem.Click, AddressOf openid2
+        AddHandler explorer_item.Click, AddressOf show_in_explorer
 
 
 
     End Sub
 
-    Public Sub all_folder(ByVal path As String)
+    Public Sub scan_folder(ByVal path As String)
 
 
         Me.Cursor = Cursors.Arrow
@@ -102,7 +102,7 @@ Public Class Form1
         Try
             ' Each recursive call checks the flag first, so a stop request unwinds the whole tree
             ' without scanning further folders.
-            If x_stop = True Then Exit Sub
+            If stop_scan = True Then Exit Sub
             Dim info As New DirectoryInfo(path)
 
 
@@ -110,46 +110,45 @@ Public Class Form1
             ' read on Windows only: Mono does not support it.
             If Environment.OSVersion.Platform <> PlatformID.Win32NT OrElse info.GetAccessControl.AccessRightType.IsNotPublic = False Then
 
-                Dim path_stop_all As String()
-                Dim path_stop_file As String()
+                Dim subfolders As String()
+                Dim shortcuts As String()
 
-                path_stop_file = Directory.GetFiles(path, "*.lnk")
+                shortcuts = Directory.GetFiles(path, "*.lnk")
 
-                path_stop_all = Directory.GetDirectories(path)
+                subfolders = Directory.GetDirectories(path)
 
                 ' These totals accumulate across all recursion levels and are reset only when a
                 ' new scan starts.
-                all_size += path_stop_all.Count
-                all_size_file += path_stop_file.Count
-                Label1.Text = language(8) & " " & all_size
-                Label2.Text = language(9) & " " & all_size_file
+                folder_count += subfolders.Count
+                shortcut_count += shortcuts.Count
+                Label1.Text = language(8) & " " & folder_count
+                Label2.Text = language(9) & " " & shortcut_count
                 ' Subfolders are scanned before this folder's shortcuts, so deeper broken links
                 ' appear in the list first.
-                For Each folds In path_stop_all
+                For Each subfolder In subfolders
                     ' DoEvents runs on every folder and every shortcut so the Stop button and form
-                    ' closing can set x_stop while this recursive scan runs on the UI thread.
+                    ' closing can set stop_scan while this recursive scan runs on the UI thread.
                     Application.DoEvents()
-                    all_folder(folds)
+                    scan_folder(subfolder)
                 Next
-                For i = 0 To path_stop_file.Count - 1
+                For i = 0 To shortcuts.Count - 1
                     ' A shortcut is listed only when its target is non-empty and exists neither as
                     ' a file nor as a folder.
-                    If ShortcutReader.link_lnk(path_file(path_stop_file(i)), name_lnk(path_stop_file(i))) <> Nothing Then
-                        If IO.File.Exists(ShortcutReader.link_lnk(path_file(path_stop_file(i)), name_lnk(path_stop_file(i)))) = False Then
-                            If IO.Directory.Exists(ShortcutReader.link_lnk(path_file(path_stop_file(i)), name_lnk(path_stop_file(i)))) = False Then
+                    If ShortcutReader.Path_lnk(folder_of(shortcuts(i)), name_lnk(shortcuts(i))) <> Nothing Then
+                        If IO.File.Exists(ShortcutReader.Path_lnk(folder_of(shortcuts(i)), name_lnk(shortcuts(i)))) = False Then
+                            If IO.Directory.Exists(ShortcutReader.Path_lnk(folder_of(shortcuts(i)), name_lnk(shortcuts(i)))) = False Then
                                 ' The column order matches the headers added on load; SubItems(1),
                                 ' the shortcut path, is what Explorer opens and delete removes.
-                                Dim addd2(2) As String
-                                addd2(0) = program_name(path_stop_file(i))
-                                addd2(1) = path_stop_file(i)
-                                addd2(2) = ShortcutReader.link_lnk(path_file(path_stop_file(i)), name_lnk(path_stop_file(i)))
-                                Dim fff As String() = addd2
+                                Dim row(2) As String
+                                row(0) = program_name(shortcuts(i))
+                                row(1) = shortcuts(i)
+                                row(2) = ShortcutReader.Path_lnk(folder_of(shortcuts(i)), name_lnk(shortcuts(i)))
 
-                                Dim Liv1 As New ListViewItem(fff)
+                                Dim item As New ListViewItem(row)
                                 ' Found items start checked, so deleting acts on all of them
                                 ' unless the user unchecks some.
-                                Liv1.Checked = True
-                                ListView1.Items.Add(Liv1)
+                                item.Checked = True
+                                ListView1.Items.Add(item)
                             End If
                         End If
                     End If
@@ -165,7 +164,7 @@ Public Class Form1
 
     End Sub
 
-    Private Sub openid()
+    Private Sub open_in_explorer()
 
 
         For Each x As Integer In ListView1.SelectedIndices
@@ -174,7 +173,7 @@ Public Class Form1
         Next
 
     End Sub
-    Private Sub openid2()
+    Private Sub show_in_explorer()
 
 
         For Each x As Integer In ListView1.SelectedIndices
@@ -184,10 +183,9 @@ Public Class Form1
 
     End Sub
 
-    Private Function path_file(ByVal path As String)
+    Private Function folder_of(ByVal path As String)
         ' For example, "C:\a\b.lnk" gives "C:\a". A path with no separator throws.
-        Dim m_Path As String = path.Substring(0, path.LastIndexOf(IO.Path.DirectorySeparatorChar))
-        Return m_Path
+        Return path.Substring(0, path.LastIndexOf(IO.Path.DirectorySeparatorChar))
     End Function
 
     Public Function program_name(ByVal value As String)
@@ -199,10 +197,8 @@ Public Class Form1
     End Function
 
     Public Function name_lnk(ByVal value As String)
-        Dim d As String = value
         ' For example, "C:\a\b.lnk" gives "b.lnk".
-        d = d.Remove(0, d.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
-        Return (d)
+        Return value.Remove(0, value.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
     End Function
 
 
@@ -214,7 +210,7 @@ Public Class Form1
         If dlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' The flag is cleared before each scan; otherwise a previous stop would end the new
             ' scan at once.
-            x_stop = False
+            stop_scan = False
             Label1.Text = ""
             Label2.Text = ""
             Label3.Text = ""
@@ -223,65 +219,65 @@ Public Class Form1
             Button1.Enabled = False
             Button2.Enabled = True
             Button3.Enabled = False
-            all_size = 0
-            all_size_file = 0
-            time_n = Environment.TickCount
+            folder_count = 0
+            shortcut_count = 0
+            scan_start_time = Environment.TickCount
             ListView1.Items.Clear()
 
-            all_folder(dlg.SelectedPath)
+            scan_folder(dlg.SelectedPath)
             ' Under Mono the scan's DoEvents takes the quit that closing the window posts. It is posted again, with
             ' no main form, since Mono posts it to the main form's window, which is gone.
             If IsDisposed Then My.Application.ApplicationContext.MainForm = Nothing : Application.Exit() : Exit Sub
-            Label3.Text = language(10) & " " & times_Function(Environment.TickCount - time_n)
+            Label3.Text = language(10) & " " & format_time(Environment.TickCount - scan_start_time)
             Label4.Text = language(11) & " " & ListView1.Items.Count
             Button2.Enabled = False
             Button1.Enabled = True
             Button3.Enabled = True
-            Dim s As String
+            Dim last_scan As String
             ' Day and month are padded to two digits and joined by dots, followed by the year.
             If Date.Today.Day < 10 Then
-                s &= "0" & Date.Today.Day & "."
+                last_scan &= "0" & Date.Today.Day & "."
             Else
-                s &= Date.Today.Day & "."
+                last_scan &= Date.Today.Day & "."
             End If
             If Date.Today.Month < 10 Then
-                s &= "0" & Date.Today.Month & "."
+                last_scan &= "0" & Date.Today.Month & "."
             Else
-                s &= Date.Today.Month & "."
+                last_scan &= Date.Today.Month & "."
             End If
 
-            s &= Today.Year
+            last_scan &= Today.Year
 
-            ' This runs once all_folder returns, whether the scan finished or was stopped.
-            My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik System Care", "Belrevik Search for damaged shortcuts", s, Microsoft.Win32.RegistryValueKind.String)
+            ' This runs once scan_folder returns, whether the scan finished or was stopped.
+            My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik System Care", "Belrevik Search for damaged shortcuts", last_scan, Microsoft.Win32.RegistryValueKind.String)
         End If
 
     End Sub
 
-    Private Function times_Function(ByVal times As UInteger)
+    Private Function format_time(ByVal times As UInteger)
 
-        Dim mim As UShort
+        Dim minutes As UShort
         ' Under a minute, the result is fractional seconds, for example 1500 gives 1.5. Otherwise
         ' 125250 gives 2 minutes, 5 seconds and 250 milliseconds.
         If times < 60000 Then
             Return times / 1000 & " " & language(16)
         End If
 
-        Dim sec As UShort = times \ 1000
-        Dim milsec As UShort = times Mod 1000
+        Dim seconds As UShort = times \ 1000
+        Dim milliseconds As UShort = times Mod 1000
 
-        While sec >= 60
-            mim += 1
-            sec -= 60
+        While seconds >= 60
+            minutes += 1
+            seconds -= 60
         End While
 
 
-        Return mim & " " & language(17) & " " & sec & " " & language(16) & " " & milsec & " " & language(18)
+        Return minutes & " " & language(17) & " " & seconds & " " & language(16) & " " & milliseconds & " " & language(18)
     End Function
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
 
-        x_stop = True
+        stop_scan = True
         Label4.Text = language(12)
         Button2.Enabled = False
         Button1.Enabled = True
@@ -292,24 +288,24 @@ Public Class Form1
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
 
-        Dim del_flal As UShort = 0
+        Dim removed As UShort = 0
         For d = 0 To ListView1.Items.Count - 1
             If ListView1.Items(d).Checked = True Then
                 Try
                     ' A failed delete replaces the path in that row with the error message and
                     ' unchecks it, so the row stays.
                     IO.File.Delete(ListView1.Items(d).SubItems(1).Text)
-                Catch se As Exception
-                    ListView1.Items(d).SubItems(1).Text = se.Message
+                Catch ex As Exception
+                    ListView1.Items(d).SubItems(1).Text = ex.Message
                     ListView1.Items(d).Checked = False
                 End Try
 
             End If
         Next
         For d = 0 To ListView1.Items.Count - 1
-            If ListView1.Items(d - del_flal).Checked = True Then
-                ListView1.Items.RemoveAt(d - del_flal)
-                del_flal += 1
+            If ListView1.Items(d - removed).Checked = True Then
+                ListView1.Items.RemoveAt(d - removed)
+                removed += 1
             End If
         Next
 
