@@ -38,7 +38,7 @@ Public Class SystemCareTests
 
     ''' <summary>The picture that the status panel shows, by the name of the field that holds it.</summary>
     Private Function StatusPicture() As String
-        For Each name In {"imade_ok", "imade_warning", "imade_error"}
+        For Each name In {"image_ok", "image_warning", "image_error"}
             If f.Belrevik_state1.PictureBox1.Image Is FieldOf(Of Bitmap)(f.Belrevik_state1, name) Then Return name
         Next
         Return Nothing
@@ -54,7 +54,7 @@ Public Class SystemCareTests
         Registry.SetValue(care, "Belrevik Cleaner", DaysAgo(7))
         Registry.SetValue(care, "Belrevik Search for damaged shortcuts", DaysAgo(0))
         Start()
-        Assert.Equal("imade_ok", StatusPicture())
+        Assert.Equal("image_ok", StatusPicture())
         Assert.Equal({f.lang(11)}, StatusTexts())
         ' The white text stands on the window's dark background picture, as the screen shows it.
         Dim label As Label = f.Belrevik_state1.Controls.OfType(Of Label).Single()
@@ -74,7 +74,7 @@ Public Class SystemCareTests
         Registry.SetValue(care, "Belrevik Cleaner", DaysAgo(8))
         Registry.SetValue(care, "Belrevik Search for damaged shortcuts", DaysAgo(1))
         Start()
-        Assert.Equal("imade_warning", StatusPicture())
+        Assert.Equal("image_warning", StatusPicture())
         Assert.Contains(f.lang(14) & vbCrLf & f.lang(15) & " " & DaysAgo(8), StatusTexts())
         Dim link As LinkLabel = f.Belrevik_state1.Controls.OfType(Of LinkLabel).Single()
         Assert.Equal(f.lang(16), link.Text)
@@ -86,7 +86,7 @@ Public Class SystemCareTests
     Public Sub Status_shows_the_error_without_dates_or_with_malformed_ones_and_without_points()
         Registry.SetValue(care, "Belrevik Search for damaged shortcuts", "xx.01.2026")
         Start()
-        Assert.Equal("imade_error", StatusPicture())
+        Assert.Equal("image_error", StatusPicture())
         Dim texts As String() = StatusTexts()
         Assert.Contains(f.lang(12), texts)
         Assert.Contains(f.lang(14) & vbCrLf & f.lang(15) & " " & f.lang(19), texts)
@@ -96,7 +96,7 @@ Public Class SystemCareTests
         Registry.SetValue(care, "Belrevik Cleaner", DaysAgo(0))
         PlantPoint()
         Start()
-        Assert.Equal("imade_error", StatusPicture())
+        Assert.Equal("image_error", StatusPicture())
         Assert.Equal(2, StatusTexts().Length)
     End Sub
 

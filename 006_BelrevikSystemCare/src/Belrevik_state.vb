@@ -3,19 +3,19 @@ Partial Public Class Belrevik_state
     ''' Each flag starts True and only a failed check below clears it, so all three True means the
     ''' OK picture.
     ''' </summary>
-    Dim belrevik_clea As Boolean = True
-    Dim belrevik_sfds As Boolean = True
-    Dim belrevik_rec As Boolean = True
-    Dim Tim_belrevik_cle As String
-    Dim Tim_belrevik_sfds As String
-    Dim imade_ok As Bitmap
-    Dim imade_error As Bitmap
-    Dim imade_warning As Bitmap
+    Dim cleaner_ok As Boolean = True
+    Dim shortcuts_ok As Boolean = True
+    Dim restore_point_ok As Boolean = True
+    Dim cleaner_date As String
+    Dim shortcuts_date As String
+    Dim image_ok As Bitmap
+    Dim image_error As Bitmap
+    Dim image_warning As Bitmap
     ''' <summary>
     ''' 0 keeps the picture chosen in Load, 1 switches to the warning image and 2 to the error
     ''' image.
     ''' </summary>
-    Dim State_Imae As UInt16 = 0
+    Dim state_image As UInt16 = 0
     Private mouseOffset As Point
     Private isMouseDown As Boolean = False
 
@@ -29,18 +29,18 @@ Partial Public Class Belrevik_state
     Private Sub Belrevik_state_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         ' Images come from the images folder beside the executable; the Bitmap constructor throws
         ' if a file is missing.
-        imade_ok = New Bitmap(Application.StartupPath & "/images/display_ok.png")
-        imade_warning = New Bitmap(Application.StartupPath & "/images/display_warning.png")
-        imade_error = New Bitmap(Application.StartupPath & "/images/display_error.png")
+        image_ok = New Bitmap(Application.StartupPath & "/images/display_ok.png")
+        image_warning = New Bitmap(Application.StartupPath & "/images/display_warning.png")
+        image_error = New Bitmap(Application.StartupPath & "/images/display_error.png")
         Me.DoubleBuffered = True
 
-        ' belrevik_sdfs_exe runs last; its State_Imae value overwrites the cleaner's, except that
+        ' check_shortcuts runs last; its state_image value overwrites the cleaner's, except that
         ' its warning leaves the cleaner's error in place.
-        load_RP()
-        belrevik_cleaner_exe()
-        belrevik_sdfs_exe()
-        If belrevik_clea = True And belrevik_rec = True And belrevik_sfds = True Then
-            Me.PictureBox1.Image = imade_ok
+        load_restore_points()
+        check_cleaner()
+        check_shortcuts()
+        If cleaner_ok = True And restore_point_ok = True And shortcuts_ok = True Then
+            Me.PictureBox1.Image = image_ok
             Dim label_ok As New Label
             label_ok.Text = Form1.lang(11)
             label_ok.AutoSize = True
@@ -52,68 +52,68 @@ Partial Public Class Belrevik_state
             ' Entries stack downward from y 10: a one-line label adds 15, a two-line label adds
             ' 30, and each link adds 30.
             Dim local_point As New Point(Me.PictureBox1.Width + 10, 10)
-            If Not belrevik_rec = True Then
-                Dim lable_belrevik_RP = New Label
-                lable_belrevik_RP.Text = Form1.lang(12)
-                lable_belrevik_RP.Location = local_point
-                lable_belrevik_RP.Font = New System.Drawing.Font(lable_belrevik_RP.Font.FontFamily, 11, FontStyle.Bold, GraphicsUnit.Pixel)
-                lable_belrevik_RP.AutoSize = True
-                lable_belrevik_RP.ForeColor = Color.Red
-                Me.Controls.Add(lable_belrevik_RP)
+            If Not restore_point_ok = True Then
+                Dim label_restore_point = New Label
+                label_restore_point.Text = Form1.lang(12)
+                label_restore_point.Location = local_point
+                label_restore_point.Font = New System.Drawing.Font(label_restore_point.Font.FontFamily, 11, FontStyle.Bold, GraphicsUnit.Pixel)
+                label_restore_point.AutoSize = True
+                label_restore_point.ForeColor = Color.Red
+                Me.Controls.Add(label_restore_point)
                 local_point = New Point(local_point.X(), local_point.Y() + 15)
-                Dim link_RP As New LinkLabel
-                link_RP.Text = Form1.lang(13)
-                link_RP.Location = local_point
-                link_RP.AutoSize = True
-                link_RP.Font = New System.Drawing.Font(lable_belrevik_RP.Font.FontFamily, 12, FontStyle.Bold, GraphicsUnit.Pixel)
+                Dim link_restore_point As New LinkLabel
+                link_restore_point.Text = Form1.lang(13)
+                link_restore_point.Location = local_point
+                link_restore_point.AutoSize = True
+                link_restore_point.Font = New System.Drawing.Font(label_restore_point.Font.FontFamily, 12, FontStyle.Bold, GraphicsUnit.Pixel)
                 local_point = New Point(local_point.X(), local_point.Y() + 30)
                 ' A parameterless sub is accepted as a MouseClick handler through relaxed delegate
                 ' conversion.
-                AddHandler link_RP.MouseClick, AddressOf Me.start_belrevik_RP
-                Me.Controls.Add(link_RP)
+                AddHandler link_restore_point.MouseClick, AddressOf Me.start_recovery_point
+                Me.Controls.Add(link_restore_point)
             End If
-            If Not belrevik_clea = True Then
-                Dim lable_belrevik_Cl = New Label
-                lable_belrevik_Cl.Text = Form1.lang(14) & Chr(13) & Chr(10) & Form1.lang(15) & " " & Tim_belrevik_cle
-                lable_belrevik_Cl.Font = New System.Drawing.Font(lable_belrevik_Cl.Font.FontFamily, 11, FontStyle.Bold, GraphicsUnit.Pixel)
-                lable_belrevik_Cl.Location = local_point
-                lable_belrevik_Cl.AutoSize = True
-                lable_belrevik_Cl.ForeColor = Color.Red
-                Me.Controls.Add(lable_belrevik_Cl)
+            If Not cleaner_ok = True Then
+                Dim label_cleaner = New Label
+                label_cleaner.Text = Form1.lang(14) & Chr(13) & Chr(10) & Form1.lang(15) & " " & cleaner_date
+                label_cleaner.Font = New System.Drawing.Font(label_cleaner.Font.FontFamily, 11, FontStyle.Bold, GraphicsUnit.Pixel)
+                label_cleaner.Location = local_point
+                label_cleaner.AutoSize = True
+                label_cleaner.ForeColor = Color.Red
+                Me.Controls.Add(label_cleaner)
                 local_point = New Point(local_point.X(), local_point.Y() + 30)
-                Dim Link_belrevik_Cl = New LinkLabel
-                Link_belrevik_Cl.Text = Form1.lang(16)
-                Link_belrevik_Cl.Location = local_point
-                Link_belrevik_Cl.AutoSize = True
-                Link_belrevik_Cl.Font = New System.Drawing.Font(lable_belrevik_Cl.Font.FontFamily, 12, FontStyle.Bold, GraphicsUnit.Pixel)
+                Dim link_cleaner = New LinkLabel
+                link_cleaner.Text = Form1.lang(16)
+                link_cleaner.Location = local_point
+                link_cleaner.AutoSize = True
+                link_cleaner.Font = New System.Drawing.Font(label_cleaner.Font.FontFamily, 12, FontStyle.Bold, GraphicsUnit.Pixel)
                 local_point = New Point(local_point.X(), local_point.Y() + 30)
-                AddHandler Link_belrevik_Cl.MouseClick, AddressOf Me.start_belrevik_cleaner
-                Me.Controls.Add(Link_belrevik_Cl)
+                AddHandler link_cleaner.MouseClick, AddressOf Me.start_belrevik_cleaner
+                Me.Controls.Add(link_cleaner)
             End If
-            If Not belrevik_sfds = True Then
-                Dim lable_belrevik_sdfs = New Label
-                lable_belrevik_sdfs.AutoSize = True
-                lable_belrevik_sdfs.ForeColor = Color.Red
-                lable_belrevik_sdfs.Text = Form1.lang(17) & Chr(13) & Chr(10) & Form1.lang(15) & " " & Tim_belrevik_sfds
-                lable_belrevik_sdfs.Location = local_point
-                lable_belrevik_sdfs.Font = New System.Drawing.Font(lable_belrevik_sdfs.Font.FontFamily, 11, FontStyle.Bold, GraphicsUnit.Pixel)
-                Me.Controls.Add(lable_belrevik_sdfs)
+            If Not shortcuts_ok = True Then
+                Dim label_shortcuts = New Label
+                label_shortcuts.AutoSize = True
+                label_shortcuts.ForeColor = Color.Red
+                label_shortcuts.Text = Form1.lang(17) & Chr(13) & Chr(10) & Form1.lang(15) & " " & shortcuts_date
+                label_shortcuts.Location = local_point
+                label_shortcuts.Font = New System.Drawing.Font(label_shortcuts.Font.FontFamily, 11, FontStyle.Bold, GraphicsUnit.Pixel)
+                Me.Controls.Add(label_shortcuts)
                 local_point = New Point(local_point.X(), local_point.Y() + 30)
-                Dim link_belrevik_sdfs = New LinkLabel
-                link_belrevik_sdfs.Text = Form1.lang(18)
-                link_belrevik_sdfs.Location = local_point
-                link_belrevik_sdfs.AutoSize = True
-                link_belrevik_sdfs.Font = New System.Drawing.Font(lable_belrevik_sdfs.Font.FontFamily, 12, FontStyle.Bold, GraphicsUnit.Pixel)
+                Dim link_shortcuts = New LinkLabel
+                link_shortcuts.Text = Form1.lang(18)
+                link_shortcuts.Location = local_point
+                link_shortcuts.AutoSize = True
+                link_shortcuts.Font = New System.Drawing.Font(label_shortcuts.Font.FontFamily, 12, FontStyle.Bold, GraphicsUnit.Pixel)
                 local_point = New Point(local_point.X(), local_point.Y() + 30)
-                AddHandler link_belrevik_sdfs.MouseClick, AddressOf Me.strat_mdfs
-                Me.Controls.Add(link_belrevik_sdfs)
+                AddHandler link_shortcuts.MouseClick, AddressOf Me.start_damaged_shortcuts
+                Me.Controls.Add(link_shortcuts)
             End If
         End If
         ' Applied after the branch above, so a warning or error picture replaces the OK image.
-        If State_Imae = 1 Then Me.PictureBox1.Image = imade_warning
-        If State_Imae = 2 Then Me.PictureBox1.Image = imade_error
+        If state_image = 1 Then Me.PictureBox1.Image = image_warning
+        If state_image = 2 Then Me.PictureBox1.Image = image_error
     End Sub
-    Private Sub start_belrevik_RP()
+    Private Sub start_recovery_point()
         Try
             Process.Start(Application.StartupPath & IO.Path.DirectorySeparatorChar & "Belrevik recovery point.exe")
         Catch ex As Exception
@@ -127,7 +127,7 @@ Partial Public Class Belrevik_state
             MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
-    Private Sub strat_mdfs()
+    Private Sub start_damaged_shortcuts()
         Try
             Process.Start(Application.StartupPath & IO.Path.DirectorySeparatorChar & "Belrevik Search for damaged shortcuts.exe")
         Catch ex As Exception
@@ -137,66 +137,66 @@ Partial Public Class Belrevik_state
     ''' <summary>
     ''' Any failure reaching WMI or reading SystemRestore counts as no restore point.
     ''' </summary>
-    Private Sub load_RP()
+    Private Sub load_restore_points()
         Try
             Dim locator As Object = GetObject("winmgmts:root/default")
-            Dim WMI_RP As Object = locator.InstancesOf("SystemRestore")
-            Dim chislo_RP(100) As Integer
-            Dim sdv As UInt16 = 0
-            For Each RP_LOCAL In WMI_RP
-                If sdv > chislo_RP.GetUpperBound(0) Then ReDim Preserve chislo_RP(sdv)
-                chislo_RP(sdv) = RP_LOCAL.SequenceNumber
-                sdv += 1
+            Dim restore_points As Object = locator.InstancesOf("SystemRestore")
+            Dim sequence_numbers(100) As Integer
+            Dim count As UInt16 = 0
+            For Each restore_point In restore_points
+                If count > sequence_numbers.GetUpperBound(0) Then ReDim Preserve sequence_numbers(count)
+                sequence_numbers(count) = restore_point.SequenceNumber
+                count += 1
             Next
-            ' With no instances sdv is 0, so the upper bound is -1 and the array is empty, which
-            ' clears belrevik_rec.
-            Dim chislo_PR_OK(sdv - 1) As UInt16
-            For sd As UInt16 = 0 To chislo_PR_OK.Count - 1
-                chislo_PR_OK(sd) = chislo_RP(sd)
+            ' With no instances count is 0, so the upper bound is -1 and the array is empty, which
+            ' clears restore_point_ok.
+            Dim found_points(count - 1) As UInt16
+            For i As UInt16 = 0 To found_points.Count - 1
+                found_points(i) = sequence_numbers(i)
             Next
-            If chislo_PR_OK.Count < 1 Then belrevik_rec = False
+            If found_points.Count < 1 Then restore_point_ok = False
 
 
         Catch ex As Exception
-            belrevik_rec = False
+            restore_point_ok = False
         End Try
 
     End Sub
-    Private Sub belrevik_cleaner_exe()
+    Private Sub check_cleaner()
 
         ' GetValue returns Nothing when the key or value is absent; an empty string also compares
         ' equal to Nothing here.
-        Dim otvet As String = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik System Care", "Belrevik Cleaner", Nothing)
-        If otvet = Nothing Then
-            State_Imae = 2
-            Tim_belrevik_cle = Form1.lang(19)
-            belrevik_clea = False
+        Dim last_run As String = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik System Care", "Belrevik Cleaner", Nothing)
+        If last_run = Nothing Then
+            state_image = 2
+            cleaner_date = Form1.lang(19)
+            cleaner_ok = False
             Exit Sub
         End If
         ' The value is read as day.month.year; fewer than three parts or a non-numeric part is
         ' handled like a missing value.
-        Dim splitst_otvet() As String = otvet.Split(".")
-        If splitst_otvet.Count > 2 Then
-            If IsNumeric(splitst_otvet(0)) And IsNumeric(splitst_otvet(1)) And IsNumeric(splitst_otvet(2)) Then
-                Tim_belrevik_cle = splitst_otvet(0) & "." & splitst_otvet(1) & "." & splitst_otvet(2)
+        Dim date_parts() As String = last_run.Split(".")
+        If date_parts.Count > 2 Then
+            If IsNumeric(date_parts(0)) And IsNumeric(date_parts(1)) And IsNumeric(date_parts(2)) Then
+                cleaner_date = date_parts(0) & "." & date_parts(1) & "." & date_parts(2)
                 ' Parts are passed as year, month, day. Older than 7 days gives a warning;
-                ' otherwise belrevik_clea stays True.
-                If minimum_time(New Date(splitst_otvet(2), splitst_otvet(1), splitst_otvet(0)), 7) Then
-                    belrevik_clea = False
-                    State_Imae = 1
+                ' otherwise cleaner_ok stays True.
+                If minimum_time(New Date(date_parts(2), date_parts(1), date_parts(0)), 7) Then
+                    cleaner_ok = False
+                    state_image = 1
                     Exit Sub
                 End If
             Else
-                belrevik_clea = False
-                Tim_belrevik_cle = Form1.lang(19)
-                State_Imae = 2
+                cleaner_ok = False
+                cleaner_date = Form1.lang(19)
+                state_image = 2
                 Exit Sub
             End If
         Else
-            Tim_belrevik_cle = Form1.lang(19)
+            cleaner_date = Form1.lang(19)
 
-            belrevik_clea = False
-            State_Imae = 2
+            cleaner_ok = False
+            state_image = 2
             Exit Sub
         End If
 
@@ -213,35 +213,35 @@ Partial Public Class Belrevik_state
             Return False
         End If
     End Function
-    Private Sub belrevik_sdfs_exe()
-        ' Same rules as belrevik_cleaner_exe, applied to the shortcut tool's registry value.
-        Dim otvet As String = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik System Care", "Belrevik Search for damaged shortcuts", Nothing)
-        If otvet = Nothing Then
-            Tim_belrevik_sfds = Form1.lang(19)
-            State_Imae = 2
-            belrevik_sfds = False
+    Private Sub check_shortcuts()
+        ' Same rules as check_cleaner, applied to the shortcut tool's registry value.
+        Dim last_run As String = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik System Care", "Belrevik Search for damaged shortcuts", Nothing)
+        If last_run = Nothing Then
+            shortcuts_date = Form1.lang(19)
+            state_image = 2
+            shortcuts_ok = False
             Exit Sub
         End If
-        Dim splitst_otvet() As String = otvet.Split(".")
-        If splitst_otvet.Count > 2 Then
-            If IsNumeric(splitst_otvet(0)) And IsNumeric(splitst_otvet(1)) And IsNumeric(splitst_otvet(2)) Then
-                Tim_belrevik_sfds = splitst_otvet(0) & "." & splitst_otvet(1) & "." & splitst_otvet(2)
-                If minimum_time(New Date(splitst_otvet(2), splitst_otvet(1), splitst_otvet(0)), 7) Then
-                    belrevik_sfds = False
-                    If State_Imae = 0 Then State_Imae = 1
+        Dim date_parts() As String = last_run.Split(".")
+        If date_parts.Count > 2 Then
+            If IsNumeric(date_parts(0)) And IsNumeric(date_parts(1)) And IsNumeric(date_parts(2)) Then
+                shortcuts_date = date_parts(0) & "." & date_parts(1) & "." & date_parts(2)
+                If minimum_time(New Date(date_parts(2), date_parts(1), date_parts(0)), 7) Then
+                    shortcuts_ok = False
+                    If state_image = 0 Then state_image = 1
                     Exit Sub
                 End If
             Else
-                belrevik_sfds = False
-                Tim_belrevik_sfds = Form1.lang(19)
-                State_Imae = 2
+                shortcuts_ok = False
+                shortcuts_date = Form1.lang(19)
+                state_image = 2
                 Exit Sub
             End If
 
         Else
-            Tim_belrevik_sfds = Form1.lang(19)
-            belrevik_sfds = False
-            State_Imae = 2
+            shortcuts_date = Form1.lang(19)
+            shortcuts_ok = False
+            state_image = 2
             Exit Sub
         End If
     End Sub

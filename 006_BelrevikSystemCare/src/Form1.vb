@@ -21,8 +21,8 @@ Public Class Form1
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Dim folder As String = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik", "language", "en-EN"), "en-EN")
-            lang = IO.File.ReadAllLines(Application.StartupPath & "\language\" & folder & "\MSC.lng")
+            Dim language_folder As String = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik", "language", "en-EN"), "en-EN")
+            lang = IO.File.ReadAllLines(Application.StartupPath & "\language\" & language_folder & "\MSC.lng")
             Text = lang(0)
             BackgroundImage = New Bitmap(Application.StartupPath & "/images/Belrevik System Care form.png")
             Belrevik_state1 = New Belrevik_state With {.Location = New Point(0, 0), .BackColor = Color.Transparent}

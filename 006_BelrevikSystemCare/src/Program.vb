@@ -1,8 +1,8 @@
 Imports System.Drawing.Drawing2D
 Imports System.Drawing.Text
 Public Class Program
-    Dim haloBmp As Bitmap
-    Dim haloBmp2 As Bitmap
+    Dim hover_image As Bitmap
+    Dim idle_image As Bitmap
     Public Program_name As String
     Public Program_image As Bitmap
     Public Program_link As String
@@ -23,12 +23,12 @@ Public Class Program
             data = New Byte() {&HFF, &HFF, &HFF, &H0, &H0, &H0, &HCF, &HCF, &HCF, &H0, &H0, &H0}
         End If
 
-        haloBmp = halotext(Program_name, New Font(Font.FontFamily, 11, Font.Style, GraphicsUnit.Pixel), Color.FromArgb(data(0), data(1), data(2)), Color.FromArgb(data(3), data(4), data(5)))
-        haloBmp2 = halotext(Program_name, New Font(Font.FontFamily, 11, Font.Style, GraphicsUnit.Pixel), Color.FromArgb(data(6), data(7), data(8)), Color.FromArgb(data(9), data(10), data(11)))
-        BackgroundImage = haloBmp2
+        hover_image = halotext(Program_name, New Font(Font.FontFamily, 11, Font.Style, GraphicsUnit.Pixel), Color.FromArgb(data(0), data(1), data(2)), Color.FromArgb(data(3), data(4), data(5)))
+        idle_image = halotext(Program_name, New Font(Font.FontFamily, 11, Font.Style, GraphicsUnit.Pixel), Color.FromArgb(data(6), data(7), data(8)), Color.FromArgb(data(9), data(10), data(11)))
+        BackgroundImage = idle_image
         ' The extra 40 pixels leave room for the 20-pixel icon at the left, since the text image
         ' is centred.
-        Size = New Size(haloBmp.Width + 40, haloBmp.Height)
+        Size = New Size(hover_image.Width + 40, hover_image.Height)
         Dim PictureBox1 As New PictureBox
         PictureBox1.Size = New Size(20, 20)
         PictureBox1.Image = Program_image
@@ -111,12 +111,12 @@ Public Class Program
     End Sub
 
     Private Sub Program_MouseLeave(sender As Object, e As System.EventArgs) Handles Me.MouseLeave
-        BackgroundImage = haloBmp2
+        BackgroundImage = idle_image
         Cursor = Cursors.Default
     End Sub
 
     Private Sub Program_MouseMove(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
-        BackgroundImage = haloBmp
+        BackgroundImage = hover_image
         Cursor = Cursors.Hand
     End Sub
 End Class
