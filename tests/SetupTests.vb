@@ -41,19 +41,19 @@ Public Class SetupTests
         Process.Start("chmod", "+x " & planted).WaitForExit()
         Start()
         Press("button_next")
-        Assert.True(Member(Of Panel)("panel_2").Visible)
+        Assert.True(Member(Of Panel)("folder_page").Visible)
         Using boxes As New MessageBoxes With {.Folder = Path.GetDirectoryName(folder)}
-            Press("button_brow")
+            Press("button_browse")
         End Using
-        Assert.Equal(folder, Member(Of TextBox)("text_box").Text)
+        Assert.Equal(folder, Member(Of TextBox)("folder_box").Text)
         Press("button_next")
-        Assert.Contains("License Agreement", Member(Of RichTextBox)("rich").Text)
+        Assert.Contains("License Agreement", Member(Of RichTextBox)("licence_box").Text)
         Using boxes As New MessageBoxes
             Press("button_next")
             Assert.StartsWith("Congratulations", boxes.Texts.Single())
         End Using
-        Assert.Equal(3UI, wizard.stat)
-        Assert.True(Member(Of Panel)("panel_5").Visible)
+        Assert.Equal(3UI, wizard.wizard_step)
+        Assert.True(Member(Of Panel)("finish_page").Visible)
         For Each program In {"Belrevik Cleaner.exe", "Belrevik recovery point.exe", "Belrevik Search for damaged shortcuts.exe",
                              "Belrevik Search for duplicate files.exe", "Belrevik Search for empty folders.exe", "Belrevik System Care.exe",
                              "Interop.Shell32.dll", "Microsoft.WindowsAPICodePack.dll", "belrevik registry base.mfrb",
@@ -91,16 +91,16 @@ Public Class SetupTests
         Start()
         Press("button_next")
         Using boxes As New MessageBoxes With {.Folder = Path.GetDirectoryName(folder)}
-            Press("button_brow")
+            Press("button_browse")
         End Using
         Press("button_next")
         Using boxes As New MessageBoxes
             Press("button_next")
             Assert.Equal(2, boxes.Texts.Count)
         End Using
-        Assert.Equal(2UI, wizard.stat)
-        Assert.True(Member(Of Panel)("panel_4").Visible)
-        Assert.False(Member(Of Panel)("panel_3").Visible)
+        Assert.Equal(2UI, wizard.wizard_step)
+        Assert.True(Member(Of Panel)("licence_page").Visible)
+        Assert.False(Member(Of Panel)("progress_page").Visible)
         Assert.True(Member(Of Button)("button_next").Enabled)
         Assert.True(Member(Of Button)("button_back").Enabled)
         Assert.True(f.ControlBox)
@@ -109,15 +109,15 @@ Public Class SetupTests
     <Fact>
     Public Sub Russian_shows_the_Russian_texts_and_licence_and_Back_returns()
         Start()
-        Member(Of ComboBox)("combo_box").SelectedIndex = 0
+        Member(Of ComboBox)("language_box").SelectedIndex = 0
         Assert.Equal("ru-RU", f.Lang)
         Assert.Equal("Далее>", Member(Of Button)("button_next").Text)
         Press("button_next")
         Press("button_back")
-        Assert.True(Member(Of Panel)("panel_1").Visible)
+        Assert.True(Member(Of Panel)("language_page").Visible)
         Press("button_next")
         Press("button_next")
-        Assert.Contains("Лицензионное соглашение", Member(Of RichTextBox)("rich").Text)
+        Assert.Contains("Лицензионное соглашение", Member(Of RichTextBox)("licence_box").Text)
     End Sub
 
     <Fact>

@@ -4,7 +4,7 @@ Public Class File
     Dim app_data_path As String = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\belrevik"
 
 
-    Public Sub del_path()
+    Public Sub delete_setup_folder()
         Try
             ' Exists is False for a Nothing or empty setup_path, so no delete runs before it is
             ' set.
@@ -15,7 +15,7 @@ Public Class File
 
         End Try
     End Sub
-    Public Sub App_data_fiel_del()
+    Public Sub delete_app_data()
         Try
 
             ' Both deletes share one Try, so a failure here also skips the belrevik folder.
@@ -31,7 +31,7 @@ Public Class File
         End Try
     End Sub
 
-    Public Sub App_data_fiel()
+    Public Sub create_app_data()
         Directory.CreateDirectory(app_data_path)
         Directory.CreateDirectory(app_data_path & "\Empty files are backup")
         Directory.CreateDirectory(app_data_path & "\Exception file")

@@ -9,11 +9,11 @@ Public Class Form1
         ' With the fixed border, this keeps the window at 600 by 400, which GUI fills.
         Me.MaximizeBox = False
         Me.FormBorderStyle = Windows.Forms.FormBorderStyle.FixedSingle
-        Dim GUI_conrol As New GUI
+        Dim gui_control As New GUI
 
 
 
-        GUI_conrol.Dock = DockStyle.Fill
-        Me.Controls.Add(GUI_conrol)
+        gui_control.Dock = DockStyle.Fill
+        Me.Controls.Add(gui_control)
     End Sub
 End Class

@@ -5,7 +5,7 @@ Imports System.IO
 ''' </summary>
 Public Class Process_kill
     Private mass_list_process() As String
-    Private Function list_program(ByVal path As String)
+    Private Function list_exe_files(ByVal path As String)
         Return Directory.GetFiles(path, "*.exe")
     End Function
     Public Sub process_kill()
@@ -59,13 +59,13 @@ Public Class Process_kill
         ' Also kills every instance of any process named like an .exe directly in setup_path. A
         ' process that can't be killed is skipped, and a missing folder means nothing is killed.
         Try
-            Dim list_process() As String
-            list_process = list_program(Form1.setup_path)
-            For i As Integer = 0 To list_process.Count - 1
-                Dim mp As Process() = Process.GetProcessesByName(Path.GetFileNameWithoutExtension(list_process(i)))
-                For x As Integer = 0 To mp.Count - 1
+            Dim exe_files() As String
+            exe_files = list_exe_files(Form1.setup_path)
+            For i As Integer = 0 To exe_files.Count - 1
+                Dim processes As Process() = Process.GetProcessesByName(Path.GetFileNameWithoutExtension(exe_files(i)))
+                For x As Integer = 0 To processes.Count - 1
                     Try
-                        mp(x).Kill()
+                        processes(x).Kill()
                     Catch ex As Exception
 
                     End Try

@@ -14,35 +14,33 @@ Public Class Registry
     ''' and data persist across lines, and only a "%" line writes them, so one path can serve
     ''' several values.
     ''' </summary>
-    Public Sub setup_reg(ByVal str() As String)
+    Public Sub setup_reg(ByVal lines() As String)
         Try
             Dim path As String
             Dim value As String
-            Dim value_kind As String
             Dim value_data As String
-            Dim value_registr_kind As UShort
-            For i As Integer = 0 To str.Count - 1
+            Dim kind As UShort
+            For i As Integer = 0 To lines.Count - 1
                 ' A line shorter than two characters throws, which shows the error and skips all
                 ' later lines.
-                If str(i)(1) = "!" Then path = str(i).Remove(0, 2)
-                If str(i)(1) = "$" Then value = str(i).Remove(0, 2)
-                If str(i)(1) = "@" Then value_data = str(i).Remove(0, 2)
-                If str(i)(1) = "%" Then
-                    value_registr_kind = CUShort(str(i).Remove(0, 2))
-                    If value_registr_kind = 0 Then
+                If lines(i)(1) = "!" Then path = lines(i).Remove(0, 2)
+                If lines(i)(1) = "$" Then value = lines(i).Remove(0, 2)
+                If lines(i)(1) = "@" Then value_data = lines(i).Remove(0, 2)
+                If lines(i)(1) = "%" Then
+                    kind = CUShort(lines(i).Remove(0, 2))
+                    If kind = 0 Then
                         My.Computer.Registry.SetValue(path, value, value_data, Microsoft.Win32.RegistryValueKind.String)
                     End If
-                    If value_registr_kind = 1 Then
+                    If kind = 1 Then
                         My.Computer.Registry.SetValue(path, value, value_data, Microsoft.Win32.RegistryValueKind.DWord)
                     End If
                     ' Data is comma-separated decimal bytes, e.g. "1,255" gives {1, 255}; a number
                     ' above 255 throws. Kinds other than 0, 1 and 2 write nothing.
-                    If value_registr_kind = 2 Then
-                        value_kind = value_data
-                        Dim value_kinds As String() = value_kind.Split(",")
-                        Dim bytes = New Byte(value_kinds.Count - 1) {}
-                        For v As Integer = 0 To value_kinds.Count - 1
-                            bytes(v) = Convert.ToByte(value_kinds(v))
+                    If kind = 2 Then
+                        Dim byte_texts As String() = value_data.Split(",")
+                        Dim bytes = New Byte(byte_texts.Count - 1) {}
+                        For v As Integer = 0 To byte_texts.Count - 1
+                            bytes(v) = Convert.ToByte(byte_texts(v))
                         Next
                         My.Computer.Registry.SetValue(path, value, bytes, Microsoft.Win32.RegistryValueKind.Binary)
                     End If
