@@ -187,7 +187,7 @@ Partial Public Class Form1
         My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik System Care", "Belrevik Cleaner", last_clean, Microsoft.Win32.RegistryValueKind.String)
 
     End Sub
-    Private Sub cleaner_clOK(ByVal keys As String)
+    Private Sub delete_current_user_key(ByVal keys As String)
         My.Computer.Registry.CurrentUser.DeleteSubKeyTree(keys)
     End Sub
     Private Sub find_registry_entries()
@@ -360,10 +360,10 @@ Partial Public Class Form1
         Next dr
 
     End Sub
-    Private Sub file_list(ByVal str As String, ByVal format As String, Optional ByVal grops As String = "")
+    Private Sub file_list(ByVal str As String, ByVal format As String, Optional ByVal group_name As String = "")
         Dim group As New ListViewGroup
-        group.Name = grops
-        group.Header = grops
+        group.Name = group_name
+        group.Header = group_name
 
         Dim size_kb As String = ""
         Dim directory As New DirectoryInfo(str)

@@ -12,7 +12,7 @@ Partial Class Form1
         file_menu = New ContextMenuStrip
         registry_menu = New ContextMenuStrip
         panel_file_clean = New Panel
-        belrevik_sett = New belrevik_setting
+        settings_button = New belrevik_setting
         share_panel = New Panel
         vk_1 = New Bitmap(Application.StartupPath & "/images/vk.png")
         vk_2 = New Bitmap(Application.StartupPath & "/images/vk_move.png")

@@ -11,7 +11,7 @@ Imports System.Management
 Partial Public Class Form1
     Inherits Form
 
-    Dim txt As String
+    Dim export_text As String
 #Region "Реестр"
     ''' <summary>
     ''' Counts the values under path, and with inAll those of its subkeys too. j is UInt16, so past
@@ -103,7 +103,7 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Recursion goes through export_values, so subkey values reach txt too. txt is a form field that is
+    ''' Recursion goes through export_values, so subkey values reach export_text too. export_text is a form field that is
     ''' never cleared, so each file holds everything built since the form was created. A missing key
     ''' writes nothing.
     ''' </summary>
@@ -123,26 +123,26 @@ Partial Public Class Form1
             ' Nothing here is caught, so one failing value ends the sub before the file is
             ' written.
             Res = {regKey.GetValueNames(i), Convert.ToString(regKey.GetValue(regKey.GetValueNames(i))), regKey.Name}
-            txt = txt + vbNewLine + "[" + regKey.Name + "]"
+            export_text = export_text + vbNewLine + "[" + regKey.Name + "]"
             Dim t As RegistryValueKind = regKey.GetValueKind(regKey.GetValueNames(i))
             If t = RegistryValueKind.DWord Then
-                txt = txt + vbNewLine + """" + regKey.GetValueNames(i) + """" + "=" + "dword:" & CInt(regKey.GetValue(regKey.GetValueNames(i))).ToString("x8")
+                export_text = export_text + vbNewLine + """" + regKey.GetValueNames(i) + """" + "=" + "dword:" & CInt(regKey.GetValue(regKey.GetValueNames(i))).ToString("x8")
             End If
             If t = RegistryValueKind.ExpandString Then
-                txt = txt + vbNewLine + """" + regKey.GetValueNames(i) + """" + "=" + "hex(2):" & BitConverter.ToString(Encoding.Unicode.GetBytes(regKey.GetValue(regKey.GetValueNames(i), "", RegistryValueOptions.DoNotExpandEnvironmentNames) & vbNullChar)).Replace("-", ",").ToLower
+                export_text = export_text + vbNewLine + """" + regKey.GetValueNames(i) + """" + "=" + "hex(2):" & BitConverter.ToString(Encoding.Unicode.GetBytes(regKey.GetValue(regKey.GetValueNames(i), "", RegistryValueOptions.DoNotExpandEnvironmentNames) & vbNullChar)).Replace("-", ",").ToLower
             End If
             If t = RegistryValueKind.MultiString Then
-                txt = txt + vbNewLine + """" + regKey.GetValueNames(i) + """" + "=" + "hex(7):" + BitConverter.ToString(Encoding.Unicode.GetBytes(String.Join(vbNullChar, CType(regKey.GetValue(regKey.GetValueNames(i)), String())) & vbNullChar & vbNullChar)).Replace("-", ",").ToLower
+                export_text = export_text + vbNewLine + """" + regKey.GetValueNames(i) + """" + "=" + "hex(7):" + BitConverter.ToString(Encoding.Unicode.GetBytes(String.Join(vbNullChar, CType(regKey.GetValue(regKey.GetValueNames(i)), String())) & vbNullChar & vbNullChar)).Replace("-", ",").ToLower
             End If
             If t = RegistryValueKind.QWord Then
-                txt = txt + vbNewLine + """" + regKey.GetValueNames(i) + """" + "=" + "hex(b):" & BitConverter.ToString(BitConverter.GetBytes(CLng(regKey.GetValue(regKey.GetValueNames(i))))).Replace("-", ",").ToLower
+                export_text = export_text + vbNewLine + """" + regKey.GetValueNames(i) + """" + "=" + "hex(b):" & BitConverter.ToString(BitConverter.GetBytes(CLng(regKey.GetValue(regKey.GetValueNames(i))))).Replace("-", ",").ToLower
             End If
             If t = RegistryValueKind.String Then
-                txt = txt + vbNewLine + """" + regKey.GetValueNames(i) + """" + "=" + """" & regKey.GetValue(regKey.GetValueNames(i)).ToString.Replace("\", "\\").Replace("""", "\""") & """"c
+                export_text = export_text + vbNewLine + """" + regKey.GetValueNames(i) + """" + "=" + """" & regKey.GetValue(regKey.GetValueNames(i)).ToString.Replace("\", "\\").Replace("""", "\""") & """"c
             End If
             ' Binary values match no branch. They still get a section header and a list row.
             If t = RegistryValueKind.Unknown Then
-                txt = txt + vbNewLine + """" + regKey.GetValueNames(i) + """" + "=" + """" & regKey.GetValue(regKey.GetValueNames(i)) & """"c
+                export_text = export_text + vbNewLine + """" + regKey.GetValueNames(i) + """" + "=" + """" & regKey.GetValue(regKey.GetValueNames(i)) & """"c
             End If
             Dim Itm As New ListViewItem(Res)
             listview.Items.Add(Itm)
@@ -151,7 +151,7 @@ Partial Public Class Form1
         Try
             ' False overwrites the file. Only IOException is caught.
             Dim SW As New StreamWriter(Environment.GetFolderPath(Environment.SpecialFolder.Desktop) & "\m.reg", False, System.Text.Encoding.UTF8)
-            SW.WriteLine(txt)
+            SW.WriteLine(export_text)
             SW.Flush()
             SW.Close()
             SW = Nothing

@@ -13,9 +13,9 @@ Partial Public Class Form1
         ' If the key or value is missing, four zero bytes are used. Byte n set to 1 ticks entry n.
         Dim list As Byte() = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik Cleaner", "list_reg", bit), bit)
         If Not list.Count = 0 Then
-            For forn = 0 To list.Count - 1
-                If list(forn) = 1 Then category_checked(forn) = True
-                If forn > category_checked.Count Then Exit For
+            For index = 0 To list.Count - 1
+                If list(index) = 1 Then category_checked(index) = True
+                If index > category_checked.Count Then Exit For
             Next
         End If
 
@@ -93,46 +93,46 @@ Partial Public Class Form1
         Dim bit As Byte() = {0, 0, 0, 0}
         Dim list As Byte() = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\belrevik\Belrevik Cleaner", "list_del", bit), bit)
         If Not list.Count = 0 Then
-            For forn = 0 To list.Count - 1
-                If list(forn) = 1 Then program_list_boolean(forn) = True
-                If forn > program_list_boolean.Count Then Exit For
+            For index = 0 To list.Count - 1
+                If list(index) = 1 Then program_list_boolean(index) = True
+                If index > program_list_boolean.Count Then Exit For
             Next
         End If
 
-        Dim belrevik_file_bd() As String = System.IO.File.ReadAllLines(Application.StartupPath & "\belrevik files base.mrf")
+        Dim file_base_lines() As String = System.IO.File.ReadAllLines(Application.StartupPath & "\belrevik files base.mrf")
         Dim group(20) As String
         Dim group_programs(20) As String
         Dim program_id(20) As String
 
         Dim lng_program_group() As String = System.IO.File.ReadAllLines(Application.StartupPath & "\language\" & language_folder & "\Group programs.lng", System.Text.Encoding.UTF8)
-        For f = 0 To belrevik_file_bd.Count - 1
+        For f = 0 To file_base_lines.Count - 1
             ' Fields are split on "?". Field 0 is a program name or a language index, and field 4
             ' is the group key.
-            Dim fields() As String = belrevik_file_bd(f).Split("?")
+            Dim fields() As String = file_base_lines(f).Split("?")
             If IsNumeric(fields(0)) Then
                 If fields(0) < program_list.Count Then fields(0) = program_list(fields(0))
             End If
             Dim group_found As Boolean = False
 
-            ' Setting fore to 21 ends the search once the group is found. Names are joined with
+            ' Setting slot to 21 ends the search once the group is found. Names are joined with
             ' "‰" and row indices with "|", for example "A‰B" and "3|7".
-            For fore = 0 To 20
-                If fields(4) = group(fore) Then
-                    group_programs(fore) += "‰" & fields(0)
-                    program_id(fore) += "|" & f
-                    fore = 21
+            For slot = 0 To 20
+                If fields(4) = group(slot) Then
+                    group_programs(slot) += "‰" & fields(0)
+                    program_id(slot) += "|" & f
+                    slot = 21
                     group_found = True
                 End If
             Next
             If Not group_found Then
                 ' A new group takes the first empty of the 21 slots. With all slots full, the row
                 ' is not added.
-                For ser = 0 To 20
-                    If group(ser) = "" Then
-                        group(ser) = fields(4)
-                        group_programs(ser) = fields(0)
-                        program_id(ser) = f
-                        ser = 21
+                For slot = 0 To 20
+                    If group(slot) = "" Then
+                        group(slot) = fields(4)
+                        group_programs(slot) = fields(0)
+                        program_id(slot) = f
+                        slot = 21
                     End If
                 Next
             End If
@@ -238,7 +238,7 @@ Partial Public Class Form1
         Next
     End Sub
     Private Function dir(ByVal path As String)
-        ' Everything from the last backslash onward is dropped, so "C:\a\b.txt" gives "C:\a". The
+        ' Everything from the last backslash onward is dropped, so "C:\a\b.export_text" gives "C:\a". The
         ' path must contain a backslash.
         path = path.Remove(path.LastIndexOf("\"), path.Length - path.LastIndexOf("\"))
         Return path

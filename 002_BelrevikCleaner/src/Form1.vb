@@ -16,7 +16,7 @@ Partial Public Class Form1
     Dim file_menu As ContextMenuStrip
     Dim registry_menu As ContextMenuStrip
     Dim panel_file_clean As Panel
-    Dim belrevik_sett As belrevik_setting
+    Dim settings_button As belrevik_setting
     Dim file_registry_lng As String()
     Dim program_list As Object()
     Public lang As Object()
@@ -194,8 +194,8 @@ Partial Public Class Form1
             Dim mini As Belrevik_mini = New Belrevik_mini()
             Controls.Add(mini)
             mini.Location = New Point(close_btn.Left - mini.Width, 5)
-            Controls.Add(belrevik_sett)
-            belrevik_sett.Location = New Point(10, 5)
+            Controls.Add(settings_button)
+            settings_button.Location = New Point(10, 5)
 
             If Not IO.File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) &
                                   "\Belrevik\Exception file\file.mfebase") Then
@@ -518,9 +518,9 @@ Partial Public Class Form1
 
     Private Sub load_up()
 
-        ' This must follow the placement of belrevik_sett, because the X position is taken from its
+        ' This must follow the placement of settings_button, because the X position is taken from its
         ' right edge.
-        button_up.Location = New Point(belrevik_sett.Left + belrevik_sett.Width + 5, 0)
+        button_up.Location = New Point(settings_button.Left + settings_button.Width + 5, 0)
         AddHandler button_up.picture.MouseClick, AddressOf up_click
         Controls.Add(button_up)
         ' The button starts hidden, and up_click hides it again when returning to the start screen.
