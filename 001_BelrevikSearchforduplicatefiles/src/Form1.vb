@@ -453,10 +453,10 @@ Public Class Form1
         ' from stacking up.
         context_menu.Items.Clear()
         Dim explorer_item As ToolStripMenuItem
-        Dim item As ListView.SelectedIndexCollection = ListView1.SelectedIndices
+        Dim selected As ListView.SelectedIndexCollection = ListView1.SelectedIndices
         explorer_item = New ToolStripMenuItem
         explorer_item.Text = language_files(29)
-        If item.Count > 1 Then explorer_item.Text = language_files(29) & "(" & item.Count & ")"
+        If selected.Count > 1 Then explorer_item.Text = language_files(29) & "(" & selected.Count & ")"
         AddHandler explorer_item.Click, AddressOf click_context
         context_menu.Items.Add(explorer_item)
     End Sub
