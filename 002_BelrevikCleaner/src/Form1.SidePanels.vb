@@ -238,7 +238,7 @@ Partial Public Class Form1
         Next
     End Sub
     Private Function dir(ByVal path As String)
-        ' Everything from the last backslash onward is dropped, so "C:\a\b.export_text" gives "C:\a". The
+        ' Everything from the last backslash onward is dropped, so "C:\a\b.txt" gives "C:\a". The
         ' path must contain a backslash.
         path = path.Remove(path.LastIndexOf("\"), path.Length - path.LastIndexOf("\"))
         Return path
